@@ -15,11 +15,11 @@ Module Support
         Dim strFlavor As String = ""
         ' Upper-casing makes the file name check case-insensitive. Path may already name the file
         ' itself.
-        Dim strPath As String = Path.ToUpper
+        Dim strPath As String = Path
         Dim dblVersion As Double
         Dim intBeta As Integer
 
-        If Not strPath.EndsWith("VERSION.TXT") Then strPath = strPath & "\VERSION.TXT"
+        If Not strPath.ToUpper.EndsWith("VERSION.TXT") Then strPath = strPath & "\VERSION.TXT"
 
         Try
             Dim strmFile As New IO.StreamReader(strPath)

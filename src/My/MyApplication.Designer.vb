@@ -15,7 +15,7 @@ Namespace My
         End Sub
         
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.AvaTax_for_Sage50.Main
+            Me.MainForm = Global.AvaTax_for_Sage50.formMain
         End Sub
     End Class
 End Namespace
