@@ -1,5 +1,5 @@
 Public Class SupportTests
-    Private Shared Function TempFolder() As String
+    Friend Shared Function TempFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Return dir

@@ -173,7 +173,7 @@ Public Class Btrieve
                 ' The percentage is written as a 16-bit integer at offset 0, scaled by 100. For
                 ' example, 32.5 becomes 3250. Values above 327.67 overflow Int16, and the catch
                 ' then returns -1.
-                Marshal.WriteInt16(.DataBuffer, 0, Percentage * 100)
+                Marshal.WriteInt16(.DataBuffer, 0, CShort(Percentage * 100))
                 Status = BTRCALL(GetByPercentage, .PB, .DataBuffer, .DataBufferLength, .KeyBuffer, .KeyBufferLength, KeyNumber)
             End With
         Catch ex As Exception

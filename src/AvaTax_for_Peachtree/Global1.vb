@@ -398,7 +398,7 @@ ErrorHandler:
         Dim bt As New Btrieve
         Dim t As New TaxAuthority
         Dim btTaxCode As New Btrieve
-        Dim s As New SalesTaxCodes
+        Dim s As New SalesTaxCode
         Dim rtn As Integer
         Dim TaxAuthorityToFind As String = String.Empty
         Dim Result As Integer = 0

@@ -17,14 +17,14 @@ Public Class frmSetTaxcodes
         Dim btrvCustomers As New Btrieve
         Dim clsCustomers As New Customers
         Dim btrvTaxCodes As New Btrieve
-        Dim clsTaxCodes As New AvaTaxCodes
+        Dim clsTaxCodes As New SalesTaxCode
         Dim bts As New PublicDefinitions.bts
         Dim ptf As New PublicDefinitions.ptf
         Dim intStatus As Short
         Dim intIndex As Integer
 
-        intStatus = btrvCustomers.btOpen(gblSage50CompanyPath & "\" & ptf.Customer, Btrieve.enumOpenMode.btOpenModeNormal)
-        If intStatus = bts.OK Then intStatus = btrvAddresses.btOpen(gblSage50CompanyPath & "\" & ptf.Address, Btrieve.enumOpenMode.btOpenModeNormal)
+        intStatus = btrvCustomers.btOpen(gblSage50CompanyPath & "\" & ptf.Customer, 0)
+        If intStatus = bts.OK Then intStatus = btrvAddresses.btOpen(gblSage50CompanyPath & "\" & ptf.Address, 0)
         ' Either open failing ends the load before Items.Clear, so a reload after a change leaves
         ' the previous list in place.
         If intStatus <> bts.OK Then
@@ -50,7 +50,7 @@ Public Class frmSetTaxcodes
             .FullRowSelect = True
             .CheckBoxes = True
 
-            intStatus = btrvCustomers.btGetFirst(Btrieve.enumGetType.btGetTypeNormal, 0)
+            intStatus = btrvCustomers.btGetFirst(0, 0)
             Do While intStatus = bts.OK
                 ' This value is compared with Addresses.CustomerRecordNumber below, so both must
                 ' hold the same customer number.
@@ -60,7 +60,7 @@ Public Class frmSetTaxcodes
                 ' no rows at all.
                 btrvAddresses.SetKeyInt32(intIndex, 0)
                 btrvAddresses.SetKeyInt32(0, 4)
-                intStatus = btrvAddresses.btGetEqual(Btrieve.enumGetType.btGetTypeEqual, 0)
+                intStatus = btrvAddresses.btGetEqual(2, 0)
                 Do While intStatus = bts.OK
                     Dim lvItem As New ListViewItem(clsCustomers.CustomerID)
                     lvItem.SubItems.Add(clsAddresses.Name)
@@ -76,14 +76,14 @@ Public Class frmSetTaxcodes
                     lvItem.SubItems.Add(clsAddresses.AddressTypeNumber.ToString)
                     .Items.Add(lvItem)
 
-                    intStatus = btrvAddresses.btGetNext(Btrieve.enumGetType.btGetTypeEqual, 0)
+                    intStatus = btrvAddresses.btGetNext(2, 0)
                     ' btGetNext moves on to the next customer's addresses in key order. Forcing
                     ' EndOfFile ends only this inner loop, and the outer loop then reads the next
                     ' customer.
                     If clsAddresses.CustomerRecordNumber <> intIndex Then intStatus = bts.EndOfFile
                 Loop
 
-                intStatus = btrvCustomers.btGetNext(Btrieve.enumGetType.btGetTypeNormal, 0)
+                intStatus = btrvCustomers.btGetNext(0, 0)
             Loop
 
             'Allow sorting of list view control
@@ -97,15 +97,15 @@ Public Class frmSetTaxcodes
         clsCustomers = Nothing
 
 
-        intStatus = btrvTaxCodes.btOpen(gblSage50CompanyPath & "\" & ptf.SalesTaxCode, Btrieve.enumOpenMode.btOpenModeNormal)
+        intStatus = btrvTaxCodes.btOpen(gblSage50CompanyPath & "\" & ptf.SalesTaxCode, 0)
         If intStatus = bts.OK Then
             clsTaxCodes.Initialize(btrvTaxCodes.ThreadIndex)
 
             Me.cbTaxCodes.Items.Clear()
-            intStatus = btrvTaxCodes.btGetFirst(Btrieve.enumGetType.btGetTypeNormal, 0)
+            intStatus = btrvTaxCodes.btGetFirst(0, 0)
             Do While intStatus = bts.OK
                 Me.cbTaxCodes.Items.Add(clsTaxCodes.SalesTaxCode)
-                intStatus = btrvTaxCodes.btGetNext(Btrieve.enumGetType.btGetTypeNormal, 0)
+                intStatus = btrvTaxCodes.btGetNext(0, 0)
             Loop
             btrvTaxCodes.btClose()
             clsTaxCodes = Nothing
@@ -236,7 +236,7 @@ Public Class frmSetTaxcodes
                     btrvAddresses.SetKeyInt32(intAddrTypNum, 4)
                     ' This is the same two-part key used in the load, so it finds exactly the
                     ' address shown in this row.
-                    Status = btrvAddresses.btGetEqual(Btrieve.enumGetType.btGetTypeEqual, 0)
+                    Status = btrvAddresses.btGetEqual(2, 0)
                     If Status <> bts.OK Then
                         MsgBox("Could not find address.  Status = " & Status)
                         ' The first failure stops the loop. Rows updated before it stay changed,
@@ -246,7 +246,7 @@ Public Class frmSetTaxcodes
 
                     clsAddresses.TaxCode = Me.cbTaxCodes.Text
 
-                    Status = btrvAddresses.btUpdate(Btrieve.enumGetType.btGetTypeEqual, 0)
+                    Status = btrvAddresses.btUpdate(2, 0)
                     If Status <> bts.OK Then
                         MsgBox("Could not update address. Status = " & Status)
                         Exit For

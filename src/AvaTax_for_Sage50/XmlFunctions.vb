@@ -293,7 +293,7 @@ Module XmlFunctions
                                         gblCompanyLookup(index).CompanyCode = Value
                                     ElseIf lookupType = "Selected" Then
                                         gblCompanyLookup(index).Selected = CBool(Value)
-                                    ElseIf lookupType = "LastTimeStamp" Then
+                                    ElseIf lookupType = "LastTimestamp" Then
                                         ' CDate parses with the current culture, matching the
                                         ' Date.ToString used when the file is written.
                                         gblCompanyLookup(index).LastTimestamp = CDate(Value)

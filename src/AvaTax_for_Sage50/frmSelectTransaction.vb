@@ -63,7 +63,7 @@ Public Class frmSelectTransaction
             Dim Status As Integer = Btrieve.btOpen(gblSage50CompanyPath & "\" & ptf.Customer, -2)
             If Status = bts.OK Then
                 myCustomers.Initialize(Btrieve.ThreadIndex)
-                Btrieve.SetKeyInt32(CustomerIndex)
+                Btrieve.SetKeyInt32(CustomerIndex, 0)
                 Status = Btrieve.btGetEqual(4)
                 If Status = bts.OK Then
                     gblSelectedDocumentCode = myCustomers.CustomerID & ":" & gblSelectedReference
@@ -133,8 +133,8 @@ Public Class frmSelectTransaction
             i = Btrieve.btOpen(gblSage50CompanyPath & "\" & ptf.General)
             If i = bts.OK Then
                 myGeneralData.Initialize(Btrieve.ThreadIndex)
-                Btrieve.SetKeyInt16(4)
-                i = Btrieve.btGetEqual()
+                Btrieve.SetKeyInt16(4, 0)
+                i = Btrieve.btGetEqual(0)
                 If Not i = bts.OK Then
                     MsgBox("Could not read general.dat file.  Status = " & i)
                     Btrieve.btClose()
@@ -423,7 +423,7 @@ Public Class frmSelectTransaction
             ' Positions key 7 at the first header of this journal in the start period. The loop
             ' below ends at the first record past EndPeriodNo or of another journal, so it relies
             ' on key 7 ordering by journal, then period.
-            btrHeader.SetKeyInt16(JournalNumber)
+            btrHeader.SetKeyInt16(JournalNumber, 0)
             btrHeader.SetKeyInt16(StartPeriodNo, 2)
             btrHeader.SetKeyString(vbNullChar, 1, 4)
             Status = btrHeader.btGetGreaterThanOrEqual(7)
@@ -591,7 +591,7 @@ Public Class frmSelectTransaction
                         DocId += 1
                         If (myTaxResult.ResultCode = SeverityLevel.Success) Then
                             ' Get customer name
-                            btrCustomer.SetKeyInt32(JrnlData.IDNumber)
+                            btrCustomer.SetKeyInt32(JrnlData.IDNumber, 0)
                             Status = btrCustomer.btGetEqual(4)
 
                             If (CustomersData.CustomerID & ":" & JrnlData.Reference) <> myTaxResult.DocCode Then
@@ -683,7 +683,7 @@ Public Class frmSelectTransaction
                     ' Detail rows are read from key 0 starting at the header's NRecord. The loop
                     ' stops at the first row of another header, so one header's rows must be
                     ' contiguous under that key.
-                    btrDetail.SetKeyInt32(JrnlData.NRecord)
+                    btrDetail.SetKeyInt32(JrnlData.NRecord, 0)
                     Status = btrDetail.btGetGreaterThanOrEqual(0)
 
                     ' Read tax rows until finding the first one.  (It should be the one for AvaTax.)
@@ -705,7 +705,7 @@ Public Class frmSelectTransaction
                                 Exit Do
                             End If
                         End If
-                        Status = btrDetail.btGetNext
+                        Status = btrDetail.btGetNext(0)
                     Loop
 
                     ' Quotes and Sales Orders never show an AvaTax status. Their status is
@@ -770,7 +770,7 @@ Public Class frmSelectTransaction
                 ' never listed as Deleted. Only the first matching document is marked.
                 Dim DocIndex As Integer = 0
                 For Each myTaxResult In historyResult.GetTaxResults
-                    btrCustomer.SetKeyInt32(JrnlData.IDNumber)
+                    btrCustomer.SetKeyInt32(JrnlData.IDNumber, 0)
                     Status = btrCustomer.btGetEqual(4)
                     If CustomersData.CustomerID & ":" & JrnlData.Reference = myTaxResult.DocCode Then
                         taxDocFound(DocIndex) = True
@@ -873,8 +873,8 @@ ExitLoop:
             Status = Btrieve.btOpen(gblSage50CompanyPath & "\" & ptf.General)
             If Status = bts.OK Then
                 myGeneralData.Initialize(Btrieve.ThreadIndex)
-                Btrieve.SetKeyInt16(4)
-                Status = Btrieve.btGetEqual()
+                Btrieve.SetKeyInt16(4, 0)
+                Status = Btrieve.btGetEqual(0)
 
                 If Not Status = bts.OK Then
                     Btrieve.btClose()
@@ -927,8 +927,8 @@ ExitLoop:
             Dim status As Integer = Btrieve.btOpen(gblSage50CompanyPath & "\" & ptf.General)
             If status = bts.OK Then
                 myGeneralData.Initialize(Btrieve.ThreadIndex)
-                Btrieve.SetKeyInt16(4)
-                status = Btrieve.btGetEqual()
+                Btrieve.SetKeyInt16(4, 0)
+                status = Btrieve.btGetEqual(0)
 
                 If Not status = bts.OK Then
                     Btrieve.btClose()
