@@ -151,57 +151,14 @@ Public Class frmSelectTransaction
                 Exit Sub
             End If
 
-            ' Ranges include today. "Last 2 Weeks" is today minus 13 days, 14 days in all, and
-            ' "Last 30 Days" is today minus 29. The month ranges start on the 1st, so "Last 6
-            ' Months" covers the current month and the five before it.
-            Select Case My.Settings.DefaultTransactionDateRange
-                Case "Sage50 Current Month"
-                    Dim CurrentPeriod As Short = myGeneralData.CurrentPeriod
-                    StartDate = myGeneralData.PeriodStartDate(CurrentPeriod)
-                    ComboBoxFrom.Text = Format(StartDate, "MMMM dd, yyyy")
-                    EndDate = myGeneralData.PeriodEndDate(CurrentPeriod)
-                    ComboBoxTo.Text = Format(EndDate, "MMMM dd, yyyy")
-                    Btrieve.btClose()
-                    Btrieve = Nothing
-                    myGeneralData = Nothing
-                Case Else
-                    ' Default reporting date selection.  Not Sage50 Current Period (month)
-                    Dim TodaysDate As Date = Today
-                    Dim Date1 As Date = Today
-                    Select Case My.Settings.DefaultTransactionDateRange
-                        Case "All"
-                            Date1 = DateSerial(TodaysDate.Year, 1, 1).AddYears(-10)
-                        Case "This Year"
-                            Date1 = DateSerial(TodaysDate.Year, 1, 1)
-                        Case "Last 6 Months"
-                            Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1).AddMonths(-5)
-                        Case "Last 3 Months"
-                            Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1).AddMonths(-2)
-                        Case "Last 2 Months"
-                            Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1).AddMonths(-1)
-                        Case "This Month"
-                            Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1)
-                        Case "Last 2 Weeks"
-                            Date1 = TodaysDate.AddDays(-14).AddDays(1)
-                        Case "Last Week"
-                            Date1 = TodaysDate.AddDays(-7).AddDays(1)
-                        Case "Last 30 Days"
-                            Date1 = TodaysDate.AddDays(-29)
-                        Case "Last 4 Days"
-                            Date1 = TodaysDate.AddDays(-3)
-                        Case "Last 3 Days"
-                            Date1 = TodaysDate.AddDays(-2)
-                        Case "Last 2 Days"
-                            Date1 = TodaysDate.AddDays(-1)
-                    End Select
-                    ' Start dates on or before 1/1/1990 are moved to 1/1/1991.
-                    If Date1 <= #1/1/1990# Then Date1 = #1/1/1991#
-                    If TodaysDate <= #1/1/1990# Then TodaysDate = Today
-                    ComboBoxFrom.Text = Format(Date1, "MMMM dd, yyyy")
-                    ComboBoxTo.Text = Format(TodaysDate, "MMMM dd, yyyy")
-                    StartDate = Date1
-                    EndDate = TodaysDate
-            End Select
+            SetDefaultDateRange(myGeneralData, StartDate, EndDate)
+            ComboBoxFrom.Text = Format(StartDate, "MMMM dd, yyyy")
+            ComboBoxTo.Text = Format(EndDate, "MMMM dd, yyyy")
+            If My.Settings.DefaultTransactionDateRange = "Sage50 Current Month" Then
+                Btrieve.btClose()
+                Btrieve = Nothing
+                myGeneralData = Nothing
+            End If
 
 
             formMain.Cursor = Cursors.WaitCursor
@@ -229,6 +186,57 @@ Public Class frmSelectTransaction
             formMain.Cursor = Cursors.Default
             Loading = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The default From and To of the transaction list, as the DefaultTransactionDateRange setting
+    ''' names it. myGeneralData holds General record 4 (the periods).
+    ''' </summary>
+    Friend Shared Sub SetDefaultDateRange(ByVal myGeneralData As GeneralData, ByRef StartDate As DateTime, ByRef EndDate As DateTime)
+        ' Ranges include today. "Last 2 Weeks" is today minus 13 days, 14 days in all, and
+        ' "Last 30 Days" is today minus 29. The month ranges start on the 1st, so "Last 6
+        ' Months" covers the current month and the five before it.
+        Select Case My.Settings.DefaultTransactionDateRange
+            Case "Sage50 Current Month"
+                Dim CurrentPeriod As Short = myGeneralData.CurrentPeriod
+                StartDate = myGeneralData.PeriodStartDate(CurrentPeriod)
+                EndDate = myGeneralData.PeriodEndDate(CurrentPeriod)
+            Case Else
+                ' Default reporting date selection.  Not Sage50 Current Period (month)
+                Dim TodaysDate As Date = Today
+                Dim Date1 As Date = Today
+                Select Case My.Settings.DefaultTransactionDateRange
+                    Case "All"
+                        Date1 = DateSerial(TodaysDate.Year, 1, 1).AddYears(-10)
+                    Case "This Year"
+                        Date1 = DateSerial(TodaysDate.Year, 1, 1)
+                    Case "Last 6 Months"
+                        Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1).AddMonths(-5)
+                    Case "Last 3 Months"
+                        Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1).AddMonths(-2)
+                    Case "Last 2 Months"
+                        Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1).AddMonths(-1)
+                    Case "This Month"
+                        Date1 = DateSerial(TodaysDate.Year, TodaysDate.Month, 1)
+                    Case "Last 2 Weeks"
+                        Date1 = TodaysDate.AddDays(-14).AddDays(1)
+                    Case "Last Week"
+                        Date1 = TodaysDate.AddDays(-7).AddDays(1)
+                    Case "Last 30 Days"
+                        Date1 = TodaysDate.AddDays(-29)
+                    Case "Last 4 Days"
+                        Date1 = TodaysDate.AddDays(-3)
+                    Case "Last 3 Days"
+                        Date1 = TodaysDate.AddDays(-2)
+                    Case "Last 2 Days"
+                        Date1 = TodaysDate.AddDays(-1)
+                End Select
+                ' Start dates on or before 1/1/1990 are moved to 1/1/1991.
+                If Date1 <= #1/1/1990# Then Date1 = #1/1/1991#
+                If TodaysDate <= #1/1/1990# Then TodaysDate = Today
+                StartDate = Date1
+                EndDate = TodaysDate
+        End Select
     End Sub
 
     Private Sub ComboBoxFrom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxFrom.Click
