@@ -260,7 +260,7 @@ Friend Class frmSelectPeachtreeDatabase
                 If subKeyName.Length >= 9 Then
                     'Is this a version of Peachtree?
                     '========================================
-                    If subKeyName.Substring(0, 9) = "Peachtree" Then
+                    If subKeyName.Substring(0, 9).ToUpper = "PEACHTREE" Then
 
                         ' Any exception abandons the rest of this key's entries, and the other
                         ' keys are still read.
@@ -317,7 +317,7 @@ Friend Class frmSelectPeachtreeDatabase
 
                                                 'Determine Peachtree version
                                                 '================================================
-                                                If strPreviousVersion.Substring(0, 9) = "Peachtree" Then
+                                                If strPreviousVersion.Substring(0, 9).ToUpper = "PEACHTREE" Then
                                                     strPreviousVersion = strPreviousVersion.Substring(10)
                                                 End If
 

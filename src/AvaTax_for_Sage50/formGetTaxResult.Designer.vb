@@ -200,7 +200,7 @@ Partial Class formGetTaxResult
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "formGetTaxResult"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Get Tax Result"
         Me.ResumeLayout(False)
 

@@ -411,6 +411,9 @@ Partial Public Class formMain
             If gblSage50CompanyName <> lblSage50Company.Text Then
                 lblSage50Company.Text = gblSage50CompanyName
                 ButtonSelectJournalTransaction.Enabled = True
+                groupBoxTaxServiceMethods.Enabled = True
+                GroupBoxTransaction.Enabled = True
+                buttonReconcileTaxHistory.Enabled = True
                 _url = gblAvalaraURL
                 _account = gblAvalaraAccount
                 _key = gblAvalaraKey

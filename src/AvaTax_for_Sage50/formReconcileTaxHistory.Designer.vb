@@ -108,7 +108,7 @@ Partial Class formReconcileTaxHistory
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "formReconcileTaxHistory"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "AvaTax Service Tax History"
         Me.ResumeLayout(False)
 

@@ -73,7 +73,7 @@ Partial Class frmPTAddress
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmPTAddress"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Address Validation"
         Me.ResumeLayout(False)
 

@@ -594,6 +594,8 @@ Public Class frmSelectTransaction
                     DkeyAC = ""
 
                     ' Get matching document from AvaTax
+                    btrCustomer.SetKeyInt32(JrnlData.IDNumber, 0)
+                    Status = btrCustomer.btGetEqual(4)
                     For Each myTaxResult In historyResult.GetTaxResults
 
                         DocId += 1
