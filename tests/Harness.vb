@@ -171,7 +171,6 @@ Public MustInherit Class ProgramTest
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Harness.Pump()
-        Mine.Remove(Main)
         Harness.Reset()
     End Sub
 End Class
