@@ -126,6 +126,7 @@ Public MustInherit Class ProgramTest
         If Not Main.Visible Then Main.Show()
         Invoke(Main, "formMain_Load", Main, EventArgs.Empty)
         Mine.Add(Main)
+        Messages.Clear()
     End Sub
 
     ''' <summary>Opens Select Journal Transaction(s), selects the rows for which Pick is true, and clicks OK.</summary>

@@ -127,16 +127,19 @@ Public Module Globals
     End Function
 
     ''' <summary>
-    ''' A timestamp is a Windows file time (100-nanosecond ticks since 1601, UTC); 0 is no time.
+    ''' A timestamp is a UTC time held as the number yyyyMMddHHmmss, the text NewTimestamp gives;
+    ''' 0 is no time.
     ''' </summary>
     Public Function TimestampToDatetime(ByVal Timestamp As Long) As String
         If Timestamp <= 0 Then Return ""
-        Return DateTime.FromFileTimeUtc(Timestamp).ToString("yyyy-MM-dd HH:mm:ss")
+        Return Timestamp.ToString("00000000000000")
     End Function
 
     Public Sub DatetimeToTimestamp(ByVal Value As String, ByRef Timestamp As Long)
-        If IsDate(Value) Then
-            Timestamp = DateTime.SpecifyKind(CDate(Value), DateTimeKind.Utc).ToFileTimeUtc()
+        Dim Parsed As Date
+        If Value IsNot Nothing AndAlso Value.Length = 14 AndAlso Long.TryParse(Value, Timestamp) Then Exit Sub
+        If Date.TryParse(Value, Parsed) Then
+            Timestamp = Long.Parse(Parsed.ToString("yyyyMMddHHmmss"))
         Else
             Timestamp = 0
         End If

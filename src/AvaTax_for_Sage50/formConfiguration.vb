@@ -669,6 +669,8 @@ Public Class formConfiguration
         ' ConfigFileIsStale whenever a value differs from the control. The config file can then be
         ' rewritten on leaving the tab even without a user change.
         cbDisableWarningMessages.Checked = gblDisableWarningMessages
+        cbAutoUpdate.Checked = gblAutoUpdate
+        cbShowAutoUpdateResults.Checked = gblShowAutoUpdateResults
 
         cbLogLevel.SelectedItem = gblLogLevel
 

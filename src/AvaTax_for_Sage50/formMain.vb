@@ -428,7 +428,7 @@ Partial Public Class formMain
             End If
         End If
         'Turn FileSystemWatcher on with the newly selected Company
-        If gblAutoUpdate And fsw.EnableRaisingEvents = False Then
+        If gblAutoUpdate Then
             fswPath(gblSage50CompanyPath)
         Else
             'Turn it off if it's no longer wanted
@@ -469,10 +469,72 @@ Partial Public Class formMain
 
     End Sub
 
+    ''' <summary>
+    ''' Watches the company's journal header file for writes; its events come on this form's thread.
+    ''' An empty or missing folder is not watched.
+    ''' </summary>
     Friend Sub fswPath(ByVal Path As String)
+        If Path = "" OrElse Not Directory.Exists(Path) Then Exit Sub
+        fsw.Path = Path
+        fsw.Filter = ptf.JrnlHdr
+        fsw.NotifyFilter = NotifyFilters.LastWrite Or NotifyFilters.Size
+        fsw.SynchronizingObject = Me
+        fsw.EnableRaisingEvents = True
     End Sub
     'File System Watcher 
+    ''' <summary>
+    ''' Auto Update: the AVATAX-coded sales transactions written since the company's last timestamp
+    ''' are taken as Select Journal Transaction(s) takes them, and their taxes computed. The watcher
+    ''' is paused meanwhile, since the tax write-back changes the same file.
+    ''' </summary>
     Private Sub fsw_Changed(ByVal sender As System.Object, ByVal e As System.IO.FileSystemEventArgs) Handles fsw.Changed
+        fsw.EnableRaisingEvents = False
+        Try
+            Dim Written As New List(Of Integer)
+            Dim Newest As Date = gblSage50LastTimestamp
+            Dim bt As New PawCom2.Btrieve, Header As New PawCom2.JrnlHdr
+            If bt.btOpen(gblSage50CompanyPath & "\" & ptf.JrnlHdr, -2) <> bts.OK Then Exit Sub
+            Header.Initialize(bt.ThreadIndex)
+            Dim Status As Integer = bt.btStepFirst()
+            Do While Status = bts.OK
+                Dim Stamp As Date
+                If Date.TryParseExact(Header.Timestamp, "yyyyMMddHHmmss", Nothing, Globalization.DateTimeStyles.None, Stamp) _
+                    AndAlso Stamp > gblSage50LastTimestamp AndAlso Header.SalesTaxCode.ToUpper.StartsWith("AVATAX") Then
+                    Written.Add(Header.NRecord)
+                    If Stamp > Newest Then Newest = Stamp
+                End If
+                Status = bt.btStepNext()
+            Loop
+            bt.btClose()
+            If Written.Count = 0 Then Exit Sub
+
+            ' Taken as Select Journal Transaction(s) takes the rows selected in its list.
+            Dim formDialog As New frmSelectTransaction
+            formDialog.Owner = Me
+            formDialog.Show()
+            For Each Item As ListViewItem In formDialog.lvTransactions.Items
+                Item.Selected = Written.Contains(CInt(Item.Tag))
+            Next
+            If formDialog.lvTransactions.SelectedItems.Count = 0 Then
+                formDialog.Close()
+                Exit Sub
+            End If
+            formDialog.ButtonOK.PerformClick()
+
+            Dim ReturnMessage As String = ComputeTaxes()
+            SetTransactionState(True)
+            DisplayTransactions()
+            If gblShowAutoUpdateResults Then
+                MsgBox(ReturnMessage)
+            Else
+                lblStatus.Text = ReturnMessage
+            End If
+            gblSage50LastTimestamp = Newest
+            gblCompanyLookup(gblCompanySelectedIndex).LastTimestamp = Newest
+            UpdateXmlGeneralData()
+        Finally
+            fsw.EnableRaisingEvents = True
+        End Try
     End Sub
 
 End Class

@@ -313,6 +313,7 @@ Public Module SampleCompany
                                    h.ShipToZipcode = Customers(row, 11)
                                    h.ShipToCountry = "USA"
                                    h.GUID = bt.NewGUID
+                                   h.Timestamp = h.NewTimestamp()
                                End Sub)
         ' Rows: the summary (line 0, receivables), the item lines, freight, then the AVATAX tax row.
         Dim itemLines As Integer = t.Lines.GetLength(0)
