@@ -17,12 +17,7 @@ Public Enum SeverityLevel
 End Enum
 
 Public Class Message
-    Public Property Name As String = ""
-    Public Property Summary As String = ""
-    Public Property Details As String = ""
-    Public Property RefersTo As String = ""
-    Public Property Source As String = "AccountSvc stand-in"
-    Public Property Severity As SeverityLevel = SeverityLevel.Error
+    Inherits Avalara.AvaTax.Adapter.Message
 End Class
 
 Public Class BaseResult
@@ -31,7 +26,7 @@ Public Class BaseResult
 
     Friend Sub Fail(ByVal Name As String, ByVal Summary As String)
         ResultCode = SeverityLevel.Error
-        Messages = {New Message With {.Name = Name, .Summary = Summary, .Details = Summary}}
+        Messages = {New Message With {.Name = Name, .Summary = Summary, .Details = Summary, .Source = "AccountSvc stand-in"}}
     End Sub
 End Class
 

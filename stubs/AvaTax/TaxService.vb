@@ -284,24 +284,37 @@ Public Class TaxSvc
         Return r
     End Function
 
-    Public Function PostTax(ByVal Request As PostTaxRequest) As PostTaxResult
-        Dim r As New PostTaxResult
+    ''' <summary>
+    ''' Runs Work on the stored document named, then saves the store; a missing document fails the
+    ''' result instead.
+    ''' </summary>
+    Private Function WithDocument(Of T As BaseResult)(ByVal r As T, ByVal Company As String, ByVal DocCode As String, ByVal DocType As DocumentType, ByVal Work As Action(Of List(Of StoredDocument), StoredDocument)) As T
         If Not SignIn(r) Then Return r
         SyncLock StoreLock
             Dim store As List(Of StoredDocument) = Load()
-            Dim doc As StoredDocument = Find(store, Request.CompanyCode, Request.DocCode, Request.DocType)
+            Dim doc As StoredDocument = Find(store, Company, DocCode, DocType)
             If doc Is Nothing Then
-                r.Fail("DocumentNotFoundError", "Document " & Request.DocCode & " was not found.", "DocCode")
-            ElseIf doc.Result.DocStatus = DocStatus.Committed Then
-                r.Fail("DocStatusError", "Document " & Request.DocCode & " is already committed.", "DocCode")
+                r.Fail("DocumentNotFoundError", "Document " & DocCode & " was not found.", "DocCode")
             Else
-                doc.Result.DocStatus = If(Request.Commit, DocStatus.Committed, DocStatus.Posted)
-                If Not String.IsNullOrEmpty(Request.NewDocCode) Then doc.Result.DocCode = Request.NewDocCode
-                r.DocStatus = doc.Result.DocStatus
+                Work(store, doc)
                 Save(store)
             End If
         End SyncLock
         Return r
+    End Function
+
+    Public Function PostTax(ByVal Request As PostTaxRequest) As PostTaxResult
+        Dim r As New PostTaxResult
+        Return WithDocument(r, Request.CompanyCode, Request.DocCode, Request.DocType,
+            Sub(store, doc)
+                If doc.Result.DocStatus = DocStatus.Committed Then
+                    r.Fail("DocStatusError", "Document " & Request.DocCode & " is already committed.", "DocCode")
+                    Exit Sub
+                End If
+                doc.Result.DocStatus = If(Request.Commit, DocStatus.Committed, DocStatus.Posted)
+                If Not String.IsNullOrEmpty(Request.NewDocCode) Then doc.Result.DocCode = Request.NewDocCode
+                r.DocStatus = doc.Result.DocStatus
+            End Sub)
     End Function
 
     ''' <summary>
@@ -309,37 +322,19 @@ Public Class TaxSvc
     ''' cancelled, and removed by the next DocDeleted.
     ''' </summary>
     Public Function CancelTax(ByVal Request As CancelTaxRequest) As CancelTaxResult
-        Dim r As New CancelTaxResult
-        If Not SignIn(r) Then Return r
-        SyncLock StoreLock
-            Dim store As List(Of StoredDocument) = Load()
-            Dim doc As StoredDocument = Find(store, Request.CompanyCode, Request.DocCode, Request.DocType)
-            If doc Is Nothing Then
-                r.Fail("DocumentNotFoundError", "Document " & Request.DocCode & " was not found.", "DocCode")
-                Return r
-            End If
-            If Request.CancelCode = CancelCode.DocDeleted AndAlso doc.Result.DocStatus <> DocStatus.Committed Then
-                store.Remove(doc)
-            Else
-                doc.Result.DocStatus = DocStatus.Cancelled
-            End If
-            Save(store)
-        End SyncLock
-        Return r
+        Return WithDocument(New CancelTaxResult, Request.CompanyCode, Request.DocCode, Request.DocType,
+            Sub(store, doc)
+                If Request.CancelCode = CancelCode.DocDeleted AndAlso doc.Result.DocStatus <> DocStatus.Committed Then
+                    store.Remove(doc)
+                Else
+                    doc.Result.DocStatus = DocStatus.Cancelled
+                End If
+            End Sub)
     End Function
 
     Public Function GetTaxHistory(ByVal Request As GetTaxHistoryRequest) As GetTaxHistoryResult
         Dim r As New GetTaxHistoryResult
-        If Not SignIn(r) Then Return r
-        SyncLock StoreLock
-            Dim doc As StoredDocument = Find(Load(), Request.CompanyCode, Request.DocCode, Request.DocType)
-            If doc Is Nothing Then
-                r.Fail("DocumentNotFoundError", "Document " & Request.DocCode & " was not found.", "DocCode")
-            Else
-                r.GetTaxResult = doc.Result
-            End If
-        End SyncLock
-        Return r
+        Return WithDocument(r, Request.CompanyCode, Request.DocCode, Request.DocType, Sub(store, doc) r.GetTaxResult = doc.Result)
     End Function
 
     Public Function ReconcileTaxHistory(ByVal Request As ReconcileTaxHistoryRequest) As ReconcileTaxHistoryResult
