@@ -52,12 +52,12 @@ Public Class JobTests
         Dim Config As formConfiguration = Configuration()
         Config.TabControl1.SelectedTab = Config.TabPageConn
         Config.ConnButtonClear.PerformClick()
-        Config.ConnButtonTestConnection.PerformClick()
-        Assert.Contains("The request has no Account: set it under Configuration > Connection.", Messages)
-        Assert.Equal("", Config.ConnLabelAvaTaxServiceVersion.Text)
-
         Config.ConnButtonEdit.PerformClick()
         Config.ConnTextboxAccount.Text = "1100000001"
+        Config.ConnButtonTestConnection.PerformClick()
+        Assert.Contains("The request has no License: set it under Configuration > Connection.", Messages)
+        Assert.Equal("", Config.ConnLabelAvaTaxServiceVersion.Text)
+
         Config.ConnTextboxKey.Text = "TESTLICENSE"
         Config.ConnButtonTestConnection.PerformClick()
         Assert.Equal("AvaTax stand-in 1.0", Config.ConnLabelAvaTaxServiceVersion.Text)

@@ -507,6 +507,11 @@ Partial Public Class formMain
             Loop
             bt.btClose()
             If Written.Count = 0 Then Exit Sub
+            ' Stored first: a change event already queued, or one dispatched while a message box
+            ' is open, then finds nothing new.
+            gblSage50LastTimestamp = Newest
+            gblCompanyLookup(gblCompanySelectedIndex).LastTimestamp = Newest
+            UpdateXmlGeneralData()
 
             ' Taken as Select Journal Transaction(s) takes the rows selected in its list.
             Dim formDialog As New frmSelectTransaction
@@ -529,9 +534,6 @@ Partial Public Class formMain
             Else
                 lblStatus.Text = ReturnMessage
             End If
-            gblSage50LastTimestamp = Newest
-            gblCompanyLookup(gblCompanySelectedIndex).LastTimestamp = Newest
-            UpdateXmlGeneralData()
         Finally
             fsw.EnableRaisingEvents = True
         End Try
