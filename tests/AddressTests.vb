@@ -44,11 +44,8 @@ Public Class AddressTests
 
     <Fact>
     Public Sub AVendorAddressTheServiceRefusesShowsItsMessage()
-        Dim bt As New Btrieve, a As New Addresses
-        bt.btOpen(Company & "\" & ptf.Address, 0)
-        a.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(101, 0)
-        bt.btGetEqual(0)
+        Dim a As New Addresses
+        Dim bt As Btrieve = Read(ptf.Address, a, 0, 101)
         a.State = "ZZ"
         bt.btUpdate(0)
         bt.btClose()

@@ -4,11 +4,8 @@ Public Class AutoUpdateTests
 
     ''' <summary>Writes invoice 1005 (header 2 and its rows again, under record 8), as the host writes one now.</summary>
     Private Sub WriteInvoice()
-        Dim bt As New Btrieve, h As New JrnlHdr
-        bt.btOpen(Company & "\" & ptf.JrnlHdr, 0)
-        h.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(2, 0)
-        bt.btGetEqual(1)
+        Dim h As New JrnlHdr
+        Dim bt As Btrieve = Read(ptf.JrnlHdr, h, 1, 2)
         h.NRecord = 8
         h.Reference = "1005"
         h.Timestamp = Format(Date.UtcNow, "yyyyMMddHHmmss")

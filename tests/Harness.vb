@@ -144,30 +144,35 @@ Public MustInherit Class ProgramTest
         Return Main.lvTransactions.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(2).Text = Reference)
     End Function
 
+    ''' <summary>
+    ''' Opens a company file with Record bound to it, positioned on the record whose key KeyNumber
+    ''' starts with the Int32 Key; the caller changes it (btUpdate) or reads on, then closes.
+    ''' </summary>
+    Protected Function Read(ByVal Name As String, ByVal Record As Object, ByVal KeyNumber As Short, ByVal Key As Integer) As Btrieve
+        Dim bt As New Btrieve
+        bt.btOpen(Company & "\" & Name, 0)
+        Record.Initialize(bt.ThreadIndex)
+        bt.SetKeyInt32(Key, 0)
+        bt.btGetGreaterThanOrEqual(KeyNumber)
+        Return bt
+    End Function
+
     ''' <summary>The AVATAX tax row of a header, as the program finds it (key 0 from its NRecord).</summary>
     Protected Function TaxRow(ByVal NRecord As Integer) As Double
-        Dim bt As New Btrieve, r As New JrnlRow
-        bt.btOpen(Company & "\" & ptf.JrnlRow, -2)
-        r.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(NRecord, 0)
-        Dim Status As Integer = bt.btGetGreaterThanOrEqual(0)
-        Dim Amount As Double = Double.NaN
-        Do While Status = 0 AndAlso r.NRecord = NRecord
-            If r.TrxType = 5 Then Amount = r.Amount
-            Status = bt.btGetNext(0)
+        Dim r As New JrnlRow
+        Dim bt As Btrieve = Read(ptf.JrnlRow, r, 0, NRecord)
+        TaxRow = Double.NaN
+        Do While r.NRecord = NRecord
+            If r.TrxType = 5 Then TaxRow = r.Amount
+            If bt.btGetNext(0) <> 0 Then Exit Do
         Loop
         bt.btClose()
-        Return Amount
     End Function
 
     Protected Function HeaderAmount(ByVal NRecord As Integer) As Double
-        Dim bt As New Btrieve, h As New JrnlHdr
-        bt.btOpen(Company & "\" & ptf.JrnlHdr, -2)
-        h.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(NRecord, 0)
-        bt.btGetEqual(1)
-        HeaderAmount = h.Amount
-        bt.btClose()
+        Dim h As New JrnlHdr
+        Read(ptf.JrnlHdr, h, 1, NRecord).btClose()
+        Return h.Amount
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

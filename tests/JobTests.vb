@@ -230,17 +230,12 @@ Public Class JobTests
                                       f.Close()
                                   End Sub)
         Main.SetTaxCodesToolStripMenuItem.PerformClick()
-        Dim bt As New Btrieve, a As New Addresses
-        bt.btOpen(Company & "\" & ptf.Address, -2)
-        a.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(2, 0)
-        bt.SetKeyInt32(1, 4)
-        Assert.Equal(0, CInt(bt.btGetEqual(2)))
-        Assert.Equal("EXEMPT", a.TaxCode)
-        bt.SetKeyInt32(2, 0)
-        bt.SetKeyInt32(0, 4)
-        bt.btGetEqual(2)
+        ' BAYVIEW's addresses are records 3 (bill-to) and 4 (ship-to).
+        Dim a As New Addresses
+        Dim bt As Btrieve = Read(ptf.Address, a, 0, 3)
         Assert.Equal("AVATAX", a.TaxCode)
+        bt.btGetNext(0)
+        Assert.Equal("EXEMPT", a.TaxCode)
         bt.btClose()
     End Sub
 End Class

@@ -6,11 +6,8 @@ Public Class RuleTests
 
     ''' <summary>Copies header 1 under a new record number, changed by Change, as the host would add one.</summary>
     Private Sub AddHeader(ByVal NRecord As Integer, ByVal Change As Action(Of JrnlHdr))
-        Dim bt As New Btrieve, h As New JrnlHdr
-        bt.btOpen(Company & "\" & ptf.JrnlHdr, 0)
-        h.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(1, 0)
-        bt.btGetEqual(1)
+        Dim h As New JrnlHdr
+        Dim bt As Btrieve = Read(ptf.JrnlHdr, h, 1, 1)
         h.NRecord = NRecord
         Change(h)
         Assert.Equal(0, CInt(bt.btInsert(1)))
@@ -47,11 +44,8 @@ Public Class RuleTests
 
     <Fact>
     Public Sub ExemptCustomersAndUnknownRegionsGetNoTax()
-        Dim bt As New Btrieve, h As New JrnlHdr
-        bt.btOpen(Company & "\" & ptf.JrnlHdr, 0)
-        h.Initialize(bt.ThreadIndex)
-        bt.SetKeyInt32(2, 0)
-        bt.btGetEqual(1)
+        Dim h As New JrnlHdr
+        Dim bt As Btrieve = Read(ptf.JrnlHdr, h, 1, 2)
         h.ShipToState = "ZZ"
         bt.btUpdate(1)
         bt.btClose()

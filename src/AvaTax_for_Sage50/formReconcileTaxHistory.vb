@@ -57,15 +57,7 @@ Public Class formReconcileTaxHistory
         Util.PostMethodCall(Me, labelCount)
 
         If historyResult.ResultCode >= SeverityLevel.Error Then
-            Dim msg As String = "Could not get tax history."
-            For Each errorMessage As Message In historyResult.Messages
-                msg = msg & vbCrLf & "Error name: " & errorMessage.Name
-                msg = msg & vbCrLf & "Severity:   " & errorMessage.Severity.ToString()
-                msg = msg & vbCrLf & "Summary:    " & errorMessage.Summary
-                msg = msg & vbCrLf & "Details:    " & errorMessage.Details
-                msg = msg & vbCrLf
-            Next
-            MsgBox(msg)
+            MsgBox("Could not get tax history." & vbCrLf & String.Join(vbCrLf, historyResult.Messages.Select(Function(m) m.Name & ": " & m.Summary)))
             Exit Sub
         End If
 

@@ -37,10 +37,7 @@ Public Class IsAuthorizedResult
 End Class
 
 Public Class Profile
-    Public Property Client As String = ""
-    Public Property Adapter As String = ""
-    Public Property Name As String = ""
-    Public Property Machine As String = ""
+    Inherits Avalara.AvaTax.Adapter.Profile
 End Class
 
 Public Class FetchRequest
