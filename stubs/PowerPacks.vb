@@ -3,8 +3,6 @@
 Option Strict On
 Option Explicit On
 
-Imports System.Drawing
-Imports System.Windows.Forms
 
 Namespace Microsoft.VisualBasic.PowerPacks
 Public MustInherit Class Shape
