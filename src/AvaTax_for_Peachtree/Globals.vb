@@ -90,14 +90,11 @@ Public Module Globals
         End SyncLock
     End Function
 
-    Public LastError As String = ""
-
     ''' <summary>
     ''' Records an error raised around a Btrieve call.
     ''' </summary>
     Public Sub SaveError(ByVal Source As String, ByVal Number As Integer, ByVal Description As String)
-        LastError = Source & " (" & Number & "): " & Description
-        Trace.WriteLine(LastError)
+        Trace.WriteLine(Source & " (" & Number & "): " & Description)
     End Sub
 
     Public Function LimitRange(ByVal Low As Integer, ByVal High As Integer, ByVal Value As Integer) As Integer
