@@ -37,7 +37,7 @@ Friend Module Harness
             If f.GetType.Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.Close()
-            ElseIf Expected.Count > 0 AndAlso Expected.Peek.Key Is f.GetType AndAlso f.Visible Then
+            ElseIf Expected.Count > 0 AndAlso Expected.Peek.Key Is f.GetType AndAlso f.Visible AndAlso Settled(f) Then
                 ' Answered from the message queue, not inside the tick: a timer does not tick
                 ' again while its handler runs, so a dialog the answer opens would wait forever.
                 Dim Answer As Action(Of Form) = Expected.Dequeue().Value
@@ -52,6 +52,12 @@ Friend Module Harness
             End If
         Next
     End Sub
+
+    ''' <summary>A dialog is answered once it has been on screen a moment, so its buttons respond.</summary>
+    Private Function Settled(ByVal f As Form) As Boolean
+        If Not FirstSeen.ContainsKey(f) Then FirstSeen(f) = Now
+        Return Now - FirstSeen(f) > TimeSpan.FromMilliseconds(200)
+    End Function
 
     ''' <summary>Lets the timer run until no expected dialog is left.</summary>
     Friend Sub Pump()
