@@ -188,6 +188,8 @@ Public Class JobTests
         Assert.Equal("24.23", Shown.labelTotalTax.Text)
         Assert.Equal(-24.23, TaxRow(2), 2)
         Assert.Equal(309.23, HeaderAmount(2), 2)
+        Assert.Equal("24.23", Row("1002").SubItems(5).Text)
+        Assert.Equal("309.23", Row("1002").SubItems(4).Text)
     End Sub
 
     <Fact>

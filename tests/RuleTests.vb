@@ -85,14 +85,36 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub AFailedResultLeavesTheTotalTaxAsItWas()
+    Public Sub AFailedResultLeavesNothingToWrite()
         Dim Failed As New GetTaxResult
         Failed.Fail("DocStatusError", "Document X is committed and cannot be changed.")
-        gblTotalTax = 5
+        gblTotalOriginalTax = -1.81
+        gblTotalTax = 24.23
         Dim Shown As formGetTaxResult = Open(New formGetTaxResult(Failed))
-        Assert.Equal(5.0, gblTotalTax)
+        Assert.Equal(-1.81, gblTotalTax)
         Assert.Equal("Error: DocStatusError - Document X is committed and cannot be changed.", Shown.lstMessages.Items(0))
         Assert.Equal(0, Shown.lvLines.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TheUseTypeBoxOfShowDetailEditsTheTransactionsCustomer()
+        SelectTransactions(Function(i) i.SubItems(2).Text = "1002")
+        Dim Edited As String = Nothing, Shown As String = Nothing
+        Expect(Of formGetTax)(Sub(f)
+                                  Invoke(f, "textCustomerUseType_Click", f.textCustomerUseType, EventArgs.Empty)
+                                  Shown = f.textCustomerUseType.Text
+                                  f.Close()
+                              End Sub)
+        Expect(Of frmCustomerEntityUseCode)(Sub(f)
+                                                Edited = f.labelCustomerID.Text
+                                                f.lvEntityUseCode.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "E").Selected = True
+                                                f.buttonOK.PerformClick()
+                                            End Sub)
+        Main.buttonGetTax.PerformClick()
+        Assert.Equal("BAYVIEW", Edited)
+        Assert.Equal("E", Shown)
+        Assert.Equal("E", gblCustomers.First(Function(c) c.CustomerID = "BAYVIEW").EntityUseCode)
+        Assert.NotEqual("E", gblCustomers.First(Function(c) c.CustomerID = "ALPINE").EntityUseCode)
     End Sub
 
     <Fact>

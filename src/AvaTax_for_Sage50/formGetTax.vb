@@ -1103,11 +1103,17 @@ Friend Class formGetTax
     End Sub
 
     Private Sub textCustomerUseType_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles textCustomerUseType.Click
-        ' If the dialog leaves it unchanged, False indexes entry 0 of gblCustomers.
-        gblSelectedCustomer = False
-        frmCustomerEntityUseCode.ShowDialog()
-        textCustomerUseType.Text = gblCustomers(gblSelectedCustomer).EntityUseCode
-        lblCustomerUseTypeDescription.Text = gblCustomers(gblSelectedCustomer).CodeDescription
+        ' The dialog edits the transaction's own customer, found in gblCustomers by customer ID.
+        For x As Integer = 0 To gblNumberOfCustomerRecords - 1
+            If gblCustomers(x).CustomerID = labelCustomerID.Text Then
+                gblSelectedCustomer = x
+                frmCustomerEntityUseCode.ShowDialog()
+                textCustomerUseType.Text = gblCustomers(gblSelectedCustomer).EntityUseCode
+                lblCustomerUseTypeDescription.Text = gblCustomers(gblSelectedCustomer).CodeDescription
+                Exit Sub
+            End If
+        Next
+        MsgBox("Could not find customer" + labelCustomerID.Text)
     End Sub
 End Class
 End Namespace

@@ -4,8 +4,8 @@ Imports Avalara.AvaTax.Adapter.TaxService
 Namespace AvaTax_for_Sage50
 ''' <summary>
 ''' Shows a tax result: the document's totals, its lines, the jurisdiction details of the selected
-''' line, and any messages. A successful result sets gblTotalTax to its TotalTax; a failed one
-''' leaves gblTotalTax as it was, so the caller writes back only a real change.
+''' line, and any messages. A successful result sets gblTotalTax to its TotalTax; any other sets it
+''' to gblTotalOriginalTax, so the caller writes back nothing.
 ''' </summary>
 Public Class formGetTaxResult
 
@@ -23,6 +23,7 @@ Public Class formGetTaxResult
     End Sub
 
     Private Sub formGetTaxResult_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        gblTotalTax = gblTotalOriginalTax
         If mResult Is Nothing Then
             lstMessages.Items.Add("No result was returned.")
             Exit Sub

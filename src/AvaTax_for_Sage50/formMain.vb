@@ -311,7 +311,10 @@ Partial Public Class formMain
         Dim formDialog As New formGetTax
         formDialog.Owner = Me
         formDialog.ShowDialog()
-        ' The list is redrawn from gblTransactions as the dialog left it.
+        ' The one listed transaction takes the amount and tax the dialog may have written.
+        GetAmountAndTax()
+        gblTransactions(0).Amount = gblTotalAmount
+        gblTransactions(0).Tax = gblTotalTax
         DisplayTransactions()
     End Sub
 
