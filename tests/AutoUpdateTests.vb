@@ -64,6 +64,21 @@ Public Class AutoUpdateTests
     End Sub
 
     <Fact>
+    Public Sub ANewInvoiceGetsItsTaxWhateverTypeTheListWasLeftOn()
+        My.MySettings.Default.TransactionTypeIndex = 7
+        My.MySettings.Default.Save()
+        Try
+            Watch(True, Date.UtcNow.AddHours(-1))
+            WriteInvoice()
+            WaitFor(Function() Messages.Count > 0, 20)
+            Assert.Equal(-24.23, TaxRow(8), 2)
+        Finally
+            My.MySettings.Default.TransactionTypeIndex = 0
+            My.MySettings.Default.Save()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub WithAutoUpdateOffANewInvoiceIsLeftAlone()
         Watch(False, Date.UtcNow.AddHours(-1))
         WriteInvoice()

@@ -92,6 +92,20 @@ Public Class JobTests
         Pick(Config.lvShipOptions, "UPS Ground")
         Invoke(Config, "lvShipOptions_Click", Config.lvShipOptions, EventArgs.Empty)
         Assert.Equal("FR020100", gblShipOptions(3).TaxCode)
+        Assert.Equal("FR", gblShipOptions(6).TaxCode)
+
+        ' The sample invoices ship UPS Ground: their freight line is sent with its code.
+        Config.buttonOK.PerformClick()
+        SelectTransactions(Function(i) i.SubItems(2).Text = "1001")
+        Main.buttonComputeTaxes.PerformClick()
+        gblSelectedDocumentCode = "ALPINE:1001"
+        Dim Sent As String = Nothing
+        Expect(Of formGetTaxHistory)(Sub(f)
+                                         Sent = f.lvLines.Items(2).SubItems(2).Text
+                                         f.Close()
+                                     End Sub)
+        Invoke(Main, "buttonGetTaxHistory_Click", Main, EventArgs.Empty)
+        Assert.Equal("FR020100", Sent)
     End Sub
 
     <Fact>

@@ -194,6 +194,7 @@ Friend Class frmSelectPeachtreeDatabase
 
     Private Sub lvPreviousCompanies_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvPreviousCompanies.DoubleClick
         UpdateSelectedCompany()
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 

@@ -326,11 +326,9 @@ Module XmlFunctions
                 'read ship methods
                 lookupElement = False
                 done3 = False
-                ' Always fills exactly ten slots. Each slot is cleared first, so a ShipOption
-                ' missing from the file leaves an empty method and tax code.
+                ' Ship options live in their own file (ReadXMLShipOptions). A slot with no
+                ' ShipOption in this file keeps the method and tax code it holds.
                 For index = 0 To 9
-                    gblShipOptions(index).ShipMethod = ""
-                    gblShipOptions(index).TaxCode = ""
                     ' Defaults to the loop position. An Index element redirects the following
                     ' fields to that slot. An Index outside 0 to 9 throws and lands in the Catch.
                     Dim lineIndex As Integer = index

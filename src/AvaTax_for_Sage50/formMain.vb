@@ -411,17 +411,17 @@ Partial Public Class formMain
         formDialog.ShowDialog()
         If gblSage50CompanyName <> "" Then
             'A valid Sage50 was selected
+            _url = gblAvalaraURL
+            _account = gblAvalaraAccount
+            _key = gblAvalaraKey
+            _userName = gblAvalaraUsername
+            _password = gblAvalaraPassword
             If gblSage50CompanyName <> lblSage50Company.Text Then
                 lblSage50Company.Text = gblSage50CompanyName
                 ButtonSelectJournalTransaction.Enabled = True
                 groupBoxTaxServiceMethods.Enabled = True
                 GroupBoxTransaction.Enabled = True
                 buttonReconcileTaxHistory.Enabled = True
-                _url = gblAvalaraURL
-                _account = gblAvalaraAccount
-                _key = gblAvalaraKey
-                _userName = gblAvalaraUsername
-                _password = gblAvalaraPassword
 
                 'Load Tax Codes
                 ReadXMLShipOptions()
@@ -495,6 +495,7 @@ Partial Public Class formMain
         Try
             Dim Written As New List(Of Integer)
             Dim Newest As Date = gblSage50LastTimestamp
+            Dim First As Date = Date.MaxValue, Last As Date = Date.MinValue
             Dim bt As New PawCom2.Btrieve, Header As New PawCom2.JrnlHdr
             If bt.btOpen(gblSage50CompanyPath & "\" & ptf.JrnlHdr, -2) <> bts.OK Then Exit Sub
             Header.Initialize(bt.ThreadIndex)
@@ -505,6 +506,8 @@ Partial Public Class formMain
                     AndAlso Stamp > gblSage50LastTimestamp AndAlso Header.SalesTaxCode.ToUpper.StartsWith("AVATAX") Then
                     Written.Add(Header.NRecord)
                     If Stamp > Newest Then Newest = Stamp
+                    If Header.TrxDate < First Then First = Header.TrxDate
+                    If Header.TrxDate > Last Then Last = Header.TrxDate
                 End If
                 Status = bt.btStepNext()
             Loop
@@ -516,10 +519,12 @@ Partial Public Class formMain
             gblCompanyLookup(gblCompanySelectedIndex).LastTimestamp = Newest
             UpdateXmlGeneralData()
 
-            ' Taken as Select Journal Transaction(s) takes the rows selected in its list.
+            ' Taken as Select Journal Transaction(s) takes the rows selected in its list, listed
+            ' whatever type and dates the list was last left on.
             Dim formDialog As New frmSelectTransaction
             formDialog.Owner = Me
             formDialog.Show()
+            formDialog.ListAllTypes(First, Last)
             For Each Item As ListViewItem In formDialog.lvTransactions.Items
                 Item.Selected = Written.Contains(CInt(Item.Tag))
             Next

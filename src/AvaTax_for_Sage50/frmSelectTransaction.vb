@@ -239,6 +239,21 @@ Public Class frmSelectTransaction
         End Select
     End Sub
 
+    ''' <summary>
+    ''' Lists every type dated FromDate to ToDate without saving a choice of the user's, as Auto
+    ''' Update takes its new transactions.
+    ''' </summary>
+    Friend Sub ListAllTypes(ByVal FromDate As Date, ByVal ToDate As Date)
+        Loading = True
+        comboType.SelectedIndex = 0
+        Loading = False
+        StartDate = FromDate
+        EndDate = ToDate
+        ComboBoxFrom.Text = Format(StartDate, "MMMM dd, yyyy")
+        ComboBoxTo.Text = Format(EndDate, "MMMM dd, yyyy")
+        DisplayTransactions()
+    End Sub
+
     Private Sub ComboBoxFrom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxFrom.Click
         Dim frmDate As New frmDate
         ' Converts the combo position to screen coordinates so the picker opens just under it. A
