@@ -118,6 +118,21 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub SavingTheTypeOfTheListKeepsTheOtherSettings()
+        Dim Settings As My.MySettings = My.MySettings.Default
+        Settings.TransactionTypeIndex = 6
+        Settings.Save()
+        Settings.Reload()
+        Try
+            Assert.Equal("Sage50 Current Month", Settings.DefaultTransactionDateRange)
+            Assert.Equal(6, Settings.TransactionTypeIndex)
+        Finally
+            Settings.TransactionTypeIndex = 0
+            Settings.Save()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheSettingsFileKeepsTheKeyAndPasswordEncrypted()
         gblAvalaraKey = "L1cense-Key"
         gblAvalaraPassword = ""
