@@ -1,6 +1,7 @@
 ' STAND-IN for the Btrieve record manager (the Windows DLL behind NativeMethods.BTRCALL), which
 ' is not on this machine. It keeps keyed record files in a format of its own (not Btrieve's) and
-' carries out the operations that Btrieve.vb sends, with Btrieve's status codes.
+' carries out the operations that the program's calls through Btrieve.vb send, with Btrieve's
+' status codes; any other operation is refused.
 Option Strict On
 Option Explicit On
 
@@ -51,7 +52,7 @@ Public Module RecordManager
     Private Const stOK As Short = 0, stInvalidOperation As Short = 1, stIOError As Short = 2, stNotOpen As Short = 3,
         stKeyNotFound As Short = 4, stDuplicate As Short = 5, stInvalidKeyNumber As Short = 6,
         stInvalidPositioning As Short = 8, stEndOfFile As Short = 9, stFileNotFound As Short = 12,
-        stBufferTooShort As Short = 22, stTransactionError As Short = 37, stNotInTransaction As Short = 39
+        stBufferTooShort As Short = 22, stNotInTransaction As Short = 39
 
     ''' <summary>A record file, shared by every open of it.</summary>
     Private Class DataFile
@@ -102,11 +103,9 @@ Public Module RecordManager
         End SyncLock
     End Function
 
+    ''' <summary>The signature btVersion binds to; the program does not ask for the version.</summary>
     Public Function BTRCALL(ByVal Operation As Short, ByVal posBlk() As Byte, ByRef DataBuffer As AvaTax_for_Peachtree.BTR_VERSION, ByRef dataLength As Integer, ByVal keyBuffer() As Byte, ByVal keyLength As Byte, ByVal keyNum As Short) As Short
-        If Operation Mod 100 <> 26 Then Return stInvalidOperation
-        DataBuffer.LocalClientVersion = 7 : DataBuffer.LocalClientRevision = 0 : DataBuffer.LocalClientID = "N"c
-        DataBuffer.LocalServerVersion = 7 : DataBuffer.LocalServerRevision = 0 : DataBuffer.LocalServerID = "W"c
-        Return stOK
+        Return stInvalidOperation
     End Function
 
     Private Function Execute(ByVal Operation As Short, ByVal pb() As Byte, ByVal data As IntPtr, ByRef dataLength As Integer, ByVal key() As Byte, ByVal keyNum As Short) As Short
@@ -115,14 +114,6 @@ Public Module RecordManager
             Case 0 : Return Open(pb, key)
             Case 19 : InTransaction = True : Return stOK
             Case 20, 21 : Return EndTransaction(op = 21)
-            Case 25, 27 : Return stOK
-            Case 26
-                Marshal.Copy(New Byte() {7, 0, 0, 0, 78, 7, 0, 0, 0, 87}, 0, data, 10)
-                Return stOK
-            Case 28
-                Cursors.Clear()
-                If InTransaction Then EndTransaction(True)
-                Return stOK
         End Select
 
         Dim c As Cursor = Nothing
@@ -137,25 +128,9 @@ Public Module RecordManager
                 Return stOK
             Case 2 : Return Insert(c, data, dataLength, key, keyNum)
             Case 3 : Return Update(c, data, dataLength, key, keyNum)
-            Case 4
-                If c.RecordId = 0 OrElse Not f.Records.ContainsKey(c.RecordId) Then Return stInvalidPositioning
-                Snapshot(f)
-                f.Records.Remove(c.RecordId)
-                Save(f)
-                Return stOK
-            Case 5 To 13 : Return GetByKey(c, op, data, dataLength, key, keyNum)
+            Case 5, 6, 9, 12 : Return GetByKey(c, op, data, dataLength, key, keyNum)
             Case 15 : Return Stat(f, data, dataLength)
-            Case 22
-                If c.RecordId = 0 Then Return stInvalidPositioning
-                Marshal.WriteInt32(data, 0, c.RecordId)
-                dataLength = 4
-                Return stOK
-            Case 23
-                Dim id As Integer = Marshal.ReadInt32(data, 0)
-                If Not f.Records.ContainsKey(id) Then Return stInvalidPositioning
-                If keyNum >= 0 AndAlso keyNum >= f.Keys.Length Then Return stInvalidKeyNumber
-                Return Deliver(c, id, keyNum, data, dataLength, key)
-            Case 24, 33, 34, 35 : Return StepTo(c, op, data, dataLength)
+            Case 24, 33 : Return StepTo(c, op, data, dataLength)
         End Select
         Return stInvalidOperation
     End Function
@@ -225,37 +200,21 @@ Public Module RecordManager
         Dim found As Integer = 0
         Select Case op
             Case 12 : If order.Count > 0 Then found = order(0)
-            Case 13 : If order.Count > 0 Then found = order(order.Count - 1)
-            Case 6, 7
+            Case 6
                 If c.RecordId = 0 OrElse c.KeyNumber <> keyNum Then Return stInvalidPositioning
-                ' The next (or previous) entry after the current one, by key value then by record.
-                If op = 6 Then
-                    For Each id As Integer In order
-                        Dim cmp As Integer = Compare(kd, KeyOf(f, keyNum, f.Records(id)), c.KeyValue)
-                        If cmp > 0 OrElse (cmp = 0 AndAlso id > c.RecordId) Then found = id : Exit For
-                    Next
-                Else
-                    For i As Integer = order.Count - 1 To 0 Step -1
-                        Dim id As Integer = order(i)
-                        Dim cmp As Integer = Compare(kd, KeyOf(f, keyNum, f.Records(id)), c.KeyValue)
-                        If cmp < 0 OrElse (cmp = 0 AndAlso id < c.RecordId) Then found = id : Exit For
-                    Next
-                End If
+                ' The next entry after the current one, by key value then by record.
+                For Each id As Integer In order
+                    Dim cmp As Integer = Compare(kd, KeyOf(f, keyNum, f.Records(id)), c.KeyValue)
+                    If cmp > 0 OrElse (cmp = 0 AndAlso id > c.RecordId) Then found = id : Exit For
+                Next
             Case Else
                 Dim wanted(kd.Length - 1) As Byte
                 Array.Copy(key, wanted, Math.Min(wanted.Length, key.Length))
-                If op = 5 OrElse op = 8 OrElse op = 9 Then
-                    For Each id As Integer In order
-                        Dim cmp As Integer = Compare(kd, KeyOf(f, keyNum, f.Records(id)), wanted)
-                        If (op = 5 AndAlso cmp = 0) OrElse (op = 8 AndAlso cmp > 0) OrElse (op = 9 AndAlso cmp >= 0) Then found = id : Exit For
-                        If op = 5 AndAlso cmp > 0 Then Exit For
-                    Next
-                Else
-                    For i As Integer = order.Count - 1 To 0 Step -1
-                        Dim cmp As Integer = Compare(kd, KeyOf(f, keyNum, f.Records(order(i))), wanted)
-                        If (op = 10 AndAlso cmp < 0) OrElse (op = 11 AndAlso cmp <= 0) Then found = order(i) : Exit For
-                    Next
-                End If
+                For Each id As Integer In order
+                    Dim cmp As Integer = Compare(kd, KeyOf(f, keyNum, f.Records(id)), wanted)
+                    If (op = 5 AndAlso cmp = 0) OrElse (op = 9 AndAlso cmp >= 0) Then found = id : Exit For
+                    If op = 5 AndAlso cmp > 0 Then Exit For
+                Next
                 If found = 0 Then Return If(op = 5, stKeyNotFound, stEndOfFile)
         End Select
         If found = 0 Then Return stEndOfFile
@@ -267,9 +226,7 @@ Public Module RecordManager
         Dim found As Integer = 0
         Select Case op
             Case 33 : If ids.Count > 0 Then found = ids(0)
-            Case 34 : If ids.Count > 0 Then found = ids(ids.Count - 1)
             Case 24 : found = ids.FirstOrDefault(Function(i) i > c.StepId)
-            Case 35 : found = ids.LastOrDefault(Function(i) i < c.StepId)
         End Select
         If found = 0 Then Return stEndOfFile
         Dim status As Short = Deliver(c, found, -1, data, dataLength, Nothing)

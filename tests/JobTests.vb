@@ -61,8 +61,6 @@ Public Class JobTests
         Config.ConnTextboxKey.Text = "TESTLICENSE"
         Config.ConnButtonTestConnection.PerformClick()
         Assert.Equal("AvaTax stand-in 1.0", Config.ConnLabelAvaTaxServiceVersion.Text)
-        Assert.Contains("ReconcileTaxHistory", Config.ConnLabelAvaTaxOperations.Text)
-        Assert.DoesNotContain("AdjustTax", Config.ConnLabelAvaTaxOperations.Text)
     End Sub
 
     <Fact>

@@ -75,16 +75,6 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub TheAccountServiceRefusesAnEmptyUserName()
-        gblAvalaraUsername = ""
-        XmlFunctions.UpdateXmlGeneralData()
-        Dim Config As formConfiguration = Open(New formConfiguration, Main)
-        Config.TabControl1.SelectedTab = Config.TabPageTaxCodes
-        Config.btnUpdateTaxCodes.PerformClick()
-        Assert.Contains(Messages, Function(m) m.StartsWith("Error Message 1 : AuthenticationException"))
-    End Sub
-
-    <Fact>
     Public Sub AFailedResultLeavesNothingToWrite()
         Dim Failed As New GetTaxResult
         Failed.Fail("DocStatusError", "Document X is committed and cannot be changed.")

@@ -124,8 +124,7 @@ Public Module Globals
     End Function
 
     ''' <summary>
-    ''' A timestamp is a UTC time held as the number yyyyMMddHHmmss, the text NewTimestamp gives;
-    ''' 0 is no time.
+    ''' A timestamp is a time held as the number yyyyMMddHHmmss; 0 is no time.
     ''' </summary>
     Public Function TimestampToDatetime(ByVal Timestamp As Long) As String
         If Timestamp <= 0 Then Return ""
@@ -242,8 +241,8 @@ Public Module Globals
     End Sub
 
     ''' <summary>
-    ''' The width of an amount in the slot's file: 8-byte IEEE below 13, 12 bytes from 13 to 18.x,
-    ''' 20 bytes from 19.
+    ''' The width of a packed amount in the slot's file: 12 bytes before 19, 20 bytes from 19.
+    ''' Below 13, GetAmount and PutAmount keep an 8-byte IEEE double instead.
     ''' </summary>
     Private Function DecimalWidth(ByVal pbIndex As Integer) As Integer
         If ThreadArray(pbIndex).PeachtreeVersion >= 19 Then Return 20

@@ -607,10 +607,10 @@ Public Class frmSelectTransaction
                     DocId = 0
                     DocCodeAC = ""
                     DkeyAC = ""
-
-                    ' Get matching document from AvaTax
                     btrCustomer.SetKeyInt32(JrnlData.IDNumber, 0)
                     Status = btrCustomer.btGetEqual(4)
+
+                    ' Get matching document from AvaTax
                     For Each myTaxResult In historyResult.GetTaxResults
 
                         DocId += 1

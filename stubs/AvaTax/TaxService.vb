@@ -113,9 +113,6 @@ Public Class TaxLine
     Public Property No As String = ""
     Public Property TaxCode As String = ""
     Public Property Taxability As Boolean
-    Public Property Taxable As Decimal
-    Public Property Exemption As Decimal
-    Public Property Rate As Decimal
     Public Property Tax As Decimal
     Public Property TaxCalculated As Decimal
     Public Property Discount As Decimal
@@ -135,8 +132,6 @@ Public Class GetTaxResult
     Public Property ReferenceCode As String = ""
     Public Property TotalAmount As Decimal
     Public Property TotalTax As Decimal
-    Public Property TotalTaxable As Decimal
-    Public Property TotalExemption As Decimal
     Public Property TaxLines As New List(Of TaxLine)
 End Class
 
@@ -153,7 +148,6 @@ End Class
 
 Public Class PostTaxResult
     Inherits BaseResult
-    Public Property DocStatus As DocStatus
 End Class
 
 Public Class CancelTaxRequest
@@ -256,16 +250,11 @@ Public Class TaxSvc
                 End If
                 tl.TaxDetails.Add(d)
                 tl.Tax += d.Tax
-                tl.Rate += If(taxable, j.Item3, 0D)
             Next
             tl.TaxCalculated = tl.Tax
-            tl.Taxable = If(taxable, line.Amount, 0D)
-            tl.Exemption = If(exempt, line.Amount, 0D)
             r.TaxLines.Add(tl)
             r.TotalAmount += line.Amount
             r.TotalTax += tl.Tax
-            r.TotalTaxable += tl.Taxable
-            r.TotalExemption += tl.Exemption
         Next
         If Request.DocType = DocumentType.SalesInvoice OrElse Request.DocType = DocumentType.ReturnInvoice Then
             SyncLock StoreLock
@@ -313,7 +302,6 @@ Public Class TaxSvc
                 End If
                 doc.Result.DocStatus = If(Request.Commit, DocStatus.Committed, DocStatus.Posted)
                 If Not String.IsNullOrEmpty(Request.NewDocCode) Then doc.Result.DocCode = Request.NewDocCode
-                r.DocStatus = doc.Result.DocStatus
             End Sub)
     End Function
 
@@ -364,7 +352,7 @@ Public Class TaxSvc
 
     Private Shared ReadOnly Serializer As New XmlSerializer(GetType(List(Of StoredDocument)))
 
-    Public Shared Function StorePath() As String
+    Private Shared Function StorePath() As String
         Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "AvaTaxStandIn", "Documents.xml")
     End Function
 
