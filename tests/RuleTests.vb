@@ -123,6 +123,18 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ALoggingEditSurvivesAClickOnAnotherControlOfTheOptionsTab()
+        Dim Config As formConfiguration = Open(New formConfiguration, Main)
+        Config.TabControl1.SelectedTab = Config.TabPageOptions
+        Config.tbLogFile.Focus()
+        Config.tbLogFile.Text = "avalog/" & gblSage50CompanyCode
+        Config.tbRequestTimeout.Focus()
+        Config.buttonOK.PerformClick()
+        XmlFunctions.ReadXMLAvalaraConfigFile()
+        Assert.Equal("avalog/" & gblSage50CompanyCode, gblLogFile)
+    End Sub
+
+    <Fact>
     Public Sub TheSettingsFileKeepsTheKeyAndPasswordEncrypted()
         gblAvalaraKey = "L1cense-Key"
         gblAvalaraPassword = ""

@@ -658,6 +658,9 @@ Public Class formConfiguration
     End Sub
 
     Private Sub TabPageOptions_Enter(sender As Object, e As EventArgs) Handles TabPageOptions.Enter
+        ' Mono raises Enter again, without Leave, when focus leaves the Logging group for the tab:
+        ' a pending edit is written first so the re-read below keeps it.
+        If ConfigFileIsStale Then XmlFunctions.UpdateXMLAvalaraConfigFile()
         XmlFunctions.ReadXMLAvalaraConfigFile()
         tbRequestTimeout.Text = gblAvaTaxRequestTimeout.ToString
 
