@@ -645,7 +645,7 @@ Public Class GeneralData
             oW2UnprintedThisYear = &H4A
             oW2UnprintedNextYear = &H4B
             oTen99UnprintedThisYear = &H4C
-            oTen99UnprintedNextYear = &H4D
+            oTen99UnprintedNextYear = &H4E
             ' Fifteen one-byte batch flags end at &H5F, where oJrnlsPreserved sits.
             oBatchFlag = &H50
             oJrnlsPreserved = &H5F
