@@ -267,7 +267,7 @@ Module AvalaraFunctions
                                         ' wins.
                                         lineItem1.TaxCode = "O0000000"
                                         For k As Integer = 0 To gblNumberOfItemTaxCodeRecords - 1
-                                            If gblItemTaxCodes(k).ItemID = LineItem.ItemID Then
+                                            If gblItemTaxCodes(k).ItemID = lineItem1.ItemCode Then
                                                 lineItem1.TaxCode = gblItemTaxCodes(k).TaxCode
                                                 Exit For
                                             End If
@@ -345,7 +345,7 @@ Module AvalaraFunctions
                         ' "" if there is none.
                         If gblNumberOfCustomerRecords > 0 Then
                             For k = 0 To gblNumberOfCustomerRecords - 1
-                                If Customer.CustomerID = gblCustomers(k).CustomerID Then
+                                If CustomerID = gblCustomers(k).CustomerID Then
                                     .CustomerUsageType = gblCustomers(k).EntityUseCode
                                     Exit For
                                 End If
@@ -402,7 +402,7 @@ Module AvalaraFunctions
                             'Sets result to 'Saved' in Invoice register.
                             If gblTransactions(i).Status <> "No number" And gblTransactions(i).Status <> "Unposted" Then
                                 Select Case gblTransactions(i).Type
-                                    Case "Sales Invoice", "Sales From Proposal", "Sales Credit Memo", "Receipt"
+                                    Case "Sales Invoice", "Sales from Proposal", "Sales Credit Memo", "Receipt"
                                         status1 = "Saved"
                                     Case Else
                                         status1 = ""
@@ -537,8 +537,9 @@ Module AvalaraFunctions
         Dim TaxService As New Avalara.AvaTax.Adapter.TaxService.TaxSvc()
         Dim rVal As Boolean = False
 
-        ' In development mode the document is deleted; otherwise it is voided.
-        If gblDevelopmentMode Then
+        ' In development mode the document is deleted, a committed one after being voided first;
+        ' otherwise it is voided.
+        If gblDevelopmentMode And Not Committed Then
             request.CancelCode = Avalara.AvaTax.Adapter.TaxService.CancelCode.DocDeleted
         Else
             request.CancelCode = Avalara.AvaTax.Adapter.TaxService.CancelCode.DocVoided
@@ -553,10 +554,11 @@ Module AvalaraFunctions
         ' An exception leaves rVal False, so the caller sees a failure.
         Try
             result = TaxService.CancelTax(request)
-            ' In development mode a committed document gets a second CancelTax with the same
-            ' request after the first succeeds. The outcome then reflects the second call.
+            ' In development mode a committed document gets a second CancelTax that deletes it
+            ' after the first succeeds. The outcome then reflects the second call.
             If result.ResultCode.ToString = "Success" And gblDevelopmentMode Then
                 If Committed Then
+                    request.CancelCode = Avalara.AvaTax.Adapter.TaxService.CancelCode.DocDeleted
                     result = TaxService.CancelTax(request)
                 End If
             End If
@@ -671,6 +673,7 @@ Module AvalaraFunctions
                             gblTransactions(i).Message = message_string
                         End If
                     Catch ex As Exception
+                        ErrCount += 1
                         MsgBox("TaxSvc.PostTax failed:" & vbCrLf & ex.Message)
                     End Try
             End Select
