@@ -102,8 +102,6 @@ Public Class Btrieve
         btDelete = 0
         Try
             btDelete = BTRCALL(4, ThreadArray(pbIndex).PB, ThreadArray(pbIndex).DataBuffer, 0, nullKey, 0, 0)
-            ' A successful delete clears IsOpen on this slot.
-            If btDelete = 0 Then ThreadArray(pbIndex).IsOpen = False
         Catch ex As Exception
             SaveError("btDelete", Err.Number, Err.Description)
             btDelete = -1
