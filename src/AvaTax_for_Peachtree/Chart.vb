@@ -67,14 +67,14 @@ Public Class Chart
         Next
 
         For I As Short = 0 To 55
-            PutAmount(pbIndex, osBudget + I * osAmountSize, 0.0#)
-            PutAmount(pbIndex, osRevised + I * osAmountSize, 0.0#)
+            If osBudget >= 0 Then PutAmount(pbIndex, osBudget + I * osAmountSize, 0.0#)
+            If osRevised >= 0 Then PutAmount(pbIndex, osRevised + I * osAmountSize, 0.0#)
         Next
 
         For I As Short = 0 To 14
-            PutAmount(pbIndex, osPurgedBalance + osDetailCredit + I * osAmountSize, 0.0#)
-            PutAmount(pbIndex, osPurgedBalance + osDetailDebit + I * osAmountSize, 0.0#)
-            PutAmount(pbIndex, osPurgedBalance + osDetailActivity + I * osAmountSize, 0.0#)
+            If osPurgedBalance >= 0 Then PutAmount(pbIndex, osPurgedBalance + osDetailCredit + 3 * I * osAmountSize, 0.0#)
+            If osPurgedBalance >= 0 Then PutAmount(pbIndex, osPurgedBalance + osDetailDebit + 3 * I * osAmountSize, 0.0#)
+            If osPurgedBalance >= 0 Then PutAmount(pbIndex, osPurgedBalance + osDetailActivity + 3 * I * osAmountSize, 0.0#)
         Next
 
         Return 0
@@ -180,6 +180,7 @@ Public Class Chart
         End Get
         Set(ByVal value As Double)
             Index = LimitRange(0, 55, Index)
+            If ptVersion < 11.0 Then Index = LimitRange(0, 41, Index)
             If osBudget >= 0 Then
                 PutAmount(pbIndex, osBudget + Index * osAmountSize, value)
             End If
@@ -355,13 +356,13 @@ Public Class Chart
                 PurgedBalanceCredit = 0.0#
             Else
                 JournalID = LimitRange(0, 14, JournalID)
-                PurgedBalanceCredit = GetAmount(pbIndex, osPurgedBalance + osDetailCredit + JournalID * osAmountSize)
+                PurgedBalanceCredit = GetAmount(pbIndex, osPurgedBalance + osDetailCredit + 3 * JournalID * osAmountSize)
             End If
         End Get
         Set(ByVal value As Double)
             If osPurgedBalance >= 0 Then
                 JournalID = LimitRange(0, 14, JournalID)
-                PutAmount(pbIndex, osPurgedBalance + osDetailCredit + JournalID * osAmountSize, value)
+                PutAmount(pbIndex, osPurgedBalance + osDetailCredit + 3 * JournalID * osAmountSize, value)
             End If
         End Set
     End Property
@@ -372,13 +373,13 @@ Public Class Chart
                 PurgedBalanceDebit = 0.0#
             Else
                 JournalID = LimitRange(0, 14, JournalID)
-                PurgedBalanceDebit = GetAmount(pbIndex, osPurgedBalance + osDetailDebit + JournalID * osAmountSize)
+                PurgedBalanceDebit = GetAmount(pbIndex, osPurgedBalance + osDetailDebit + 3 * JournalID * osAmountSize)
             End If
         End Get
         Set(ByVal value As Double)
             If osPurgedBalance >= 0 Then
                 JournalID = LimitRange(0, 14, JournalID)
-                PutAmount(pbIndex, osPurgedBalance + osDetailDebit + JournalID * osAmountSize, value)
+                PutAmount(pbIndex, osPurgedBalance + osDetailDebit + 3 * JournalID * osAmountSize, value)
             End If
         End Set
     End Property
@@ -387,7 +388,7 @@ Public Class Chart
         Get
             If osPurgedBalance >= 0 Then
                 JournalID = LimitRange(0, 14, JournalID)
-                PurgedBalanceNet = GetAmount(pbIndex, osPurgedBalance + osDetailActivity + JournalID * osAmountSize)
+                PurgedBalanceNet = GetAmount(pbIndex, osPurgedBalance + osDetailActivity + 3 * JournalID * osAmountSize)
             Else
                 PurgedBalanceNet = 0.0#
             End If
@@ -395,7 +396,7 @@ Public Class Chart
         Set(ByVal value As Double)
             If osPurgedBalance >= 0 Then
                 JournalID = LimitRange(0, 14, JournalID)
-                PutAmount(pbIndex, osPurgedBalance + osDetailActivity + JournalID * osAmountSize, value)
+                PutAmount(pbIndex, osPurgedBalance + osDetailActivity + 3 * JournalID * osAmountSize, value)
             End If
         End Set
     End Property
