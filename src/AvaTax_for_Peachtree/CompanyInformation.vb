@@ -384,14 +384,14 @@ Public Class CompanyInformation
 
     ' --------------------------------------------------------------------------------
     ' DirDepAccountNumber Property
-    '   char[64]
+    '   char[18]
     ' --------------------------------------------------------------------------------
     Public Property DirDepAccountNumber() As String
         Get
             Return GetString(pbIndex, osDirDepAccountNumber, 64)
         End Get
         Set(ByVal Value As String)
-            PutString(pbIndex, osDirDepAccountNumber, Value, 64)
+            PutString(pbIndex, osDirDepAccountNumber, Value, 18)
         End Set
     End Property
 
@@ -568,14 +568,14 @@ Public Class CompanyInformation
 
     ' --------------------------------------------------------------------------------
     ' DirDepRoutingNumber Property
-    '   char[64]
+    '   char[10]
     ' --------------------------------------------------------------------------------
     Public Property DirDepRoutingNumber() As String
         Get
             Return GetString(pbIndex, osDirDepRoutingNumber, 64)
         End Get
         Set(ByVal Value As String)
-            PutString(pbIndex, osDirDepRoutingNumber, Value, 64)
+            PutString(pbIndex, osDirDepRoutingNumber, Value, 10)
         End Set
     End Property
 
