@@ -890,6 +890,9 @@ Public Class Customers
         ' Branches test the highest version first, so a layout for a newer version has to go above
         ' this one or a lower test will claim it. An offset of -1 marks a field that has no place
         ' in that layout.
+        oLastSavedAt = -1
+        oCreditStatusMsg = -1
+        oGUID = -1
         If ptVersion >= 21 Then
             oCustomerId = 0
             oCustomerType = 21
@@ -1231,7 +1234,7 @@ Public Class Customers
             oPaymentDefaultData = 3124
             oCardholderAddress = 3128
             oCCNumber = 3283
-            oCCStoredAcctRef = 2063
+            oCCStoredAcctRef = -1
             oCCMaskedNumber = -1
             oCCExpirationDate = -1
             oUseReceiptWindowsSettingsNot = 3318
@@ -1378,7 +1381,7 @@ Public Class Customers
             oIndex = 2786
             ' The web address exists only from 8.
             If ptVersion >= 8 Then
-                oWeb = 2880
+                oWeb = 2790
             Else
                 oWeb = -1
             End If
