@@ -1103,7 +1103,7 @@ Public Class DefaultCustomerData
                 oNextEmailCCM = oNextEmailInvoice + 21
                 oNextEmailQuote = oNextEmailCCM + 21
                 oCreditStatus = oNextEmailQuote + 21
-                oDefPrtStatementType = 10195
+                oDefPrtStatementType = oCreditStatus + 4
                 oNextProposal = 10099
             Else
                 ' The version 17 login strings take 31, 31, 31, 33 and 33 bytes, 159 in all,
@@ -1388,7 +1388,7 @@ Public Class DefaultCustomerData
             oGLSalesAccountIndex = 1348
             oPaymentMethod = 1352
             oDefaultPayMethod = 1562
-            oNextSONumber = 1683
+            oNextSONumber = 1583
             oFCAppearsAs = 1604
             oMerchant_ID = 1625
             oMerchant_TID = 1656
