@@ -228,12 +228,12 @@ Namespace AvaTax_for_Peachtree
             ' Indices 0 to 30 cover 31 entries, the count accepted by the EE properties from
             ' version 14.
             For I = 0 To 30
-                PutAmount(pbIndex, CShort(oEE + ((I * oEELen) + oEEAmount)), CDbl(0))
+                EEAmount(I) = CDbl(0)
             Next
             ' There are 10 ER entries, 0-based, matching ERAmount's 1 to 10 minus 1 in the ER
             ' properties.
             For I = 0 To 9
-                PutAmount(pbIndex, CShort(oER + (I * oERLen) + oERAmount), CDbl(0))
+                If ptVersion >= 13 Then PutAmount(pbIndex, CShort(oER + (I * oERLen) + oERAmount), CDbl(0))
             Next
         End If
 
@@ -261,7 +261,7 @@ Namespace AvaTax_for_Peachtree
         For I = 0 To 19
             ' There are 20 rates, each oAmountLength apart, matching PayRateAmount's 1 to 20
             ' range.
-            PutAmount(pbIndex, CShort(oPayRateAmount + (I * oAmountLength)), CDbl(0))
+            If ptVersion < 19 Then PutAmount(pbIndex, CShort(oPayRateAmount + (I * oAmountLength)), CDbl(0))
         Next
 
         'Clear the Payroll array values
@@ -589,11 +589,11 @@ Namespace AvaTax_for_Peachtree
         Get
             If ptVersion >= 19 Then Return 0
             Dim TempIndex1 As Short = 0
-            ' Before version 14 the entry number is used as given from 1. From 14 on, 0 is
-            ' accepted too, which gives the 31 entries that fit between oEE and oER. EE entries
-            ' are not shifted by -1, unlike the ER properties.
+            ' Before version 14 the entry number is taken from 1 and shifted by -1. From 14 on, 0 is
+            ' accepted too, which gives the 31 entries that fit between oEE and oER. From 14 on EE
+            ' entries are not shifted by -1, unlike the ER properties.
             If ptVersion < 14 Then
-                TempIndex1 = LimitRange(1, 30, Index1)
+                TempIndex1 = LimitRange(1, 30, Index1) - 1
             Else
                 TempIndex1 = LimitRange(0, 30, Index1)
             End If
@@ -604,7 +604,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex1 As Short = 0
             If ptVersion < 14 Then
-                TempIndex1 = LimitRange(1, 30, Index1)
+                TempIndex1 = LimitRange(1, 30, Index1) - 1
             Else
                 TempIndex1 = LimitRange(0, 30, Index1)
             End If
@@ -617,7 +617,7 @@ Namespace AvaTax_for_Peachtree
         Get
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -641,7 +641,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -664,7 +664,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Return ""
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -684,7 +684,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -709,7 +709,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Return Nothing
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -719,7 +719,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -732,7 +732,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Return 0
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -747,7 +747,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -760,7 +760,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Return 0
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -774,7 +774,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -787,7 +787,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Return Nothing
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -797,7 +797,7 @@ Namespace AvaTax_for_Peachtree
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
             If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 30, Index)
+                TempIndex = LimitRange(1, 30, Index) - 1
             Else
                 TempIndex = LimitRange(0, 30, Index)
             End If
@@ -990,21 +990,13 @@ Namespace AvaTax_for_Peachtree
         Get
             If ptVersion >= 19 Then Return Nothing
             Dim TempIndex As Short = 0
-            If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 10, Index) - 1
-            Else
-                TempIndex = LimitRange(0, 10, Index) - 1
-            End If
+            TempIndex = LimitRange(1, 10, Index) - 1
             Return GetBooleanFromByte(pbIndex, CShort(oER + (TempIndex * oERLen) + oERCalcOn))
         End Get
         Set(value As Boolean)
             If ptVersion >= 19 Then Exit Property
             Dim TempIndex As Short = 0
-            If ptVersion < 14 Then
-                TempIndex = LimitRange(1, 10, Index) - 1
-            Else
-                TempIndex = LimitRange(0, 10, Index) - 1
-            End If
+            TempIndex = LimitRange(1, 10, Index) - 1
             PutBooleanToByte(pbIndex, CShort(oER + (TempIndex * oERLen) + oERCalcOn), value)
         End Set
     End Property
@@ -2536,7 +2528,7 @@ Namespace AvaTax_for_Peachtree
                             oTelephone = 7443
                             oPayRateAmount = 7464
                             oCustomFields = 7624
-                            oSalesRep = 7929
+                            oSalesRep = 7829
                             oEmployee = 7830
                             oAcctData = 7831
                             oPayMethod = 7931
