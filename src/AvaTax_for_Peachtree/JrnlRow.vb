@@ -464,8 +464,10 @@ Public Class JrnlRow
                 Return 423
             ElseIf ptVersion < 14 Then
                 Return 491
-            Else
+            ElseIf ptVersion < 19 Then
                 Return 461
+            Else
+                Return 513
             End If
         End Get
     End Property
@@ -994,7 +996,7 @@ Public Class JrnlRow
             osCostOfSalesTrx = 90
             osTrxType = 94
             osAmount = 98
-            osStockingQuantity = 107
+            osStockingQuantity = 106
             osStockingUnitPrice = -1
             osExtension = 122
             osAmountShipped = 130
