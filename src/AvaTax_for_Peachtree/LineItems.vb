@@ -1283,7 +1283,7 @@ Public Class LineItems
             'Make sure the value passed in is within bounds
             lbIndex = LimitRange(1, 20, Index)
 
-            Call PutString(pbIndex, osPrimaryAttribID + ((lbIndex - 1) * 5), Value, 21)
+            Call PutString(pbIndex, osPrimaryAttribID + ((lbIndex - 1) * 5), Value, 5)
         End Set
     End Property
 
@@ -1556,7 +1556,7 @@ Public Class LineItems
             'Make sure the value passed in is within bounds
             lbIndex = LimitRange(1, 20, Index)
 
-            Call PutString(pbIndex, osSecondAttribID + ((lbIndex - 1) * 5), Value, 21)
+            Call PutString(pbIndex, osSecondAttribID + ((lbIndex - 1) * 5), Value, 5)
         End Set
     End Property
 
@@ -2425,7 +2425,7 @@ Public Class LineItems
             osVendorIndex = 1120
             osPartNumber = -1
             osLocation = 5060
-            osMinimumStock = 1146
+            osMinimumStock = 1141
             osReorderQuantity = 1149
             osItemNote = 1157
             ' 1410 + 100 * 29 = 4310, osCustomField.
@@ -2492,7 +2492,7 @@ Public Class LineItems
             osMasterItemIndex = -1
             osMasterItemID = -1
             osItemClass = 394
-            osNumberOfComponents = 1408
+            osNumberOfComponents = 1406
             osSSSecondAttribID = -1
             osUseMultiplePacks = -1
             osPurchasingGUID = -1
