@@ -32,6 +32,12 @@ Module Support
             Exit Sub
         End Try
 
+        If strFlavor Is Nothing Then
+            Flavor = "<unknown>"
+            Version = 0
+            Exit Sub
+        End If
+
         'Hack for V17.0
         If strFlavor.StartsWith("F") Then strFlavor = strFlavor.Substring(1)
 
