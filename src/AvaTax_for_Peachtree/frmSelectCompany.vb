@@ -95,6 +95,7 @@ Friend Class frmSelectCompany
             Me.Close()
         End If
         frm.Close()
+        frm.Dispose()
         frm = Nothing
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -112,7 +113,7 @@ Friend Class frmSelectCompany
         Me.tvDirectories.Nodes.Clear()
         Me.tvDirectories.Nodes.Add(rootNode)
         Me.Fill(dirInfo, rootNode)
-        Me.tvDirectories.Nodes(0).FirstNode.EnsureVisible()
+        If Me.tvDirectories.Nodes(0).FirstNode IsNot Nothing Then Me.tvDirectories.Nodes(0).FirstNode.EnsureVisible()
 
         ' A folder counts as a company only when all three files are present; this decides below
         ' whether the path names one company or a folder holding several.
@@ -330,9 +331,14 @@ Friend Class frmSelectCompany
             .Items.Clear()
             ' The designer sets List view; Details is needed to show the subitem columns.
             .View = View.Details
-            Dim DI As New System.IO.DirectoryInfo(mCompanyFolderPath)
+            Dim dirs() As System.IO.DirectoryInfo = {}
+            Try
+                Dim DI As New System.IO.DirectoryInfo(mCompanyFolderPath)
+                dirs = DI.GetDirectories
+            Catch ex As Exception
+            End Try
             ' Iterate through each subdirectory checking for company files
-            For Each d As System.IO.DirectoryInfo In DI.GetDirectories
+            For Each d As System.IO.DirectoryInfo In dirs
                 intCtr = 0
                 Try
                     For Each f As System.IO.FileInfo In d.GetFiles
@@ -434,7 +440,9 @@ Friend Class frmSelectCompany
         Dim AllUsers As String = "Software\Peachtree"
         Dim Key2Open As String = ""
         Dim sl As String()
-        sl = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AllUsers, False).GetSubKeyNames()
+        Dim pk As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(AllUsers, False)
+        If pk Is Nothing Then Return ""
+        sl = pk.GetSubKeyNames()
         Dim Result As String = ""
         For Each s As String In sl
             If s = "Version" Then
