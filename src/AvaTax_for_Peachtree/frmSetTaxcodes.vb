@@ -110,7 +110,7 @@ Public Class frmSetTaxcodes
             btrvTaxCodes.btClose()
             clsTaxCodes = Nothing
             ' This picks a default code so the text is not empty. The value written is
-            ' cbTaxCodes.Text, so it can be typed text that is not in the list.
+            ' cbTaxCodes.Text, which must match an entry in the list.
             If Me.cbTaxCodes.Items.Count > 0 Then Me.cbTaxCodes.SelectedIndex = 0
         Else
             MsgBox("Could not open Sage50 sales tax code data.  Status = " & intStatus)
@@ -215,6 +215,11 @@ Public Class frmSetTaxcodes
         Dim bts As New PublicDefinitions.bts
         Dim ptf As New PublicDefinitions.ptf
         Dim intAddrRecNum As Integer, intAddrTypNum As Integer
+
+        If Not Me.cbTaxCodes.Items.Contains(Me.cbTaxCodes.Text) Then
+            MsgBox("Select a tax code from the list.")
+            Exit Sub
+        End If
 
         Status = btrvAddresses.btOpen(gblSage50CompanyPath & "\" & ptf.Address, 0)
         If Status <> bts.OK Then

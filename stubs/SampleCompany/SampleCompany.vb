@@ -146,12 +146,12 @@ Public Module SampleCompany
     End Sub
 
     Private Sub WriteTaxCode()
-        Insert(ptf.SalesTaxCode, 1, Sub(bt, n)
+        Insert(ptf.SalesTaxCode, 2, Sub(bt, n)
                                         Dim s As New SalesTaxCode
                                         s.Initialize(bt.ThreadIndex)
                                         s.ClearRecord()
-                                        s.SalesTaxCode = "AVATAX"
-                                        s.Description = "AvaTax calculated sales tax"
+                                        s.SalesTaxCode = {"AVATAX", "EXEMPT"}(n - 1)
+                                        s.Description = {"AvaTax calculated sales tax", "Exempt sales"}(n - 1)
                                         s.Authority(1) = "AVALARA"
                                     End Sub)
         Insert(ptf.TaxAuthority, 1, Sub(bt, n)
