@@ -67,7 +67,7 @@ Namespace AvaTax_for_Peachtree
 
             ' AddDays(-1) subtracts 24 hours from the UTC value, so the date part can cross a
             ' month or year boundary.
-            NewTimestamp = Format(ClockTime.AddDays(-1), "yyyyMMddhhmmss")
+            NewTimestamp = Format(ClockTime.AddDays(-1), "yyyyMMddHHmmss")
 
         End Function
         '
@@ -432,7 +432,7 @@ Namespace AvaTax_for_Peachtree
         Public Property DirDepAllocationMethod(ByVal Index As Short) As Integer
             Get
                 Dim ndx As Short
-                ' The allocation method is an Int32 at 74 in the slot.
+                ' The allocation method is an Int32 at osDDAllocationMethod in the slot.
                 ndx = LimitRange(1, MAX_DIRECT_DEPOSITS, Index)
                 DirDepAllocationMethod = GetInt32(pbIndex, osDirDepDist + (ndx - 1) * osDDLength + osDDAllocationMethod)
             End Get
@@ -447,7 +447,7 @@ Namespace AvaTax_for_Peachtree
             Get
                 Dim ndx As Short
                 ndx = LimitRange(1, MAX_DIRECT_DEPOSITS, Index)
-                ' The amount sits at 62 in the slot and is read through GetAmount.
+                ' The amount sits at osDDAmount in the slot and is read through GetAmount.
                 DirDepAmount = GetAmount(pbIndex, osDirDepDist + (ndx - 1) * osDDLength + osDDAmount)
             End Get
             Set(ByVal Value As Double)
@@ -2292,7 +2292,7 @@ Namespace AvaTax_for_Peachtree
                 osMemorizedID = NULL_OFFSET
                 osMemorizedShipToIdx = NULL_OFFSET
                 osMemorizedRemitToIdx = NULL_OFFSET
-                osOrderNumber = 706
+                osOrderNumber = 669
                 osWaitingOnbill = 690
                 osCustomerInvoiceNo = 691
                 osPaymentDate = 712
@@ -2608,7 +2608,7 @@ Namespace AvaTax_for_Peachtree
                 osTrxVoidedBy = 2930
                 osJrnlTypeEx = 2934
                 osCCName = 2938
-                osCCAddress1 = 2980
+                osCCAddress1 = 2978
                 osCCAddress2 = 3009
                 osCCCity = 3040
                 osCCState = 3061
@@ -2824,8 +2824,15 @@ Namespace AvaTax_for_Peachtree
                 osDDRoutingNumber = 24
                 osDDDrctDpstGUID = 34
                 osDDAmtPctToDistribute = 50
-                osDDAmount = 62
-                osDDAllocationMethod = 74
+                If ptVersion >= 19 Then
+                    osDDAmount = 70
+                    osDDAllocationMethod = 90
+                    osDDLength = 94
+                Else
+                    osDDAmount = 62
+                    osDDAllocationMethod = 74
+                    osDDLength = 78
+                End If
             Else
                 osDDIsDDDistLocked = 0
                 osDDTransactionCode = 4
@@ -2833,8 +2840,9 @@ Namespace AvaTax_for_Peachtree
                 osDDRoutingNumber = 24
                 osDDDrctDpstGUID = 34
                 osDDAmtPctToDistribute = 50
-                osDDAmount = 62
-                osDDAllocationMethod = 74
+                osDDAmount = 58
+                osDDAllocationMethod = 66
+                osDDLength = 70
             End If
 
             ' This is the width of one amount, used as the stride between pay levels. It must
