@@ -949,7 +949,7 @@ Namespace AvaTax_for_Peachtree
                 Me.oAccountNumber = 1429
                 Me.oVendorIndex = 1455
                 Me.oEmail = 1459
-                Me.oWeb = 1574
+                Me.oWeb = 1524
                 Me.oEmployeeIndex = -1
                 Me.oFormsDeliveryFlags = -1
                 Me.oFormsDeliveryFlags2 = -1
