@@ -49,7 +49,7 @@ Public Class AccountSvc
     Public Function GetCompany(ByVal CompanyCode As String) As Avalara.AvaTax.Services.Proxies.Public.AccountSvcProxy.Company
         Dim req As New Avalara.AvaTax.Services.Proxies.Public.AccountSvcProxy.FetchRequest
         req.Fields = "*,Contacts,Children,Parent"
-        req.Filters = "'CompanyCode='" + CompanyCode + "'"
+        req.Filters = "CompanyCode='" + CompanyCode + "'"
 
         Dim Result As Avalara.AvaTax.Services.Proxies.Public.AccountSvcProxy.CompanyFetchResult = MyBase.CompanyFetch(req)
 
