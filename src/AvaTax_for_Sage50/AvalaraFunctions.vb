@@ -290,7 +290,7 @@ Module AvalaraFunctions
                             Else
                                 Line.TaxCode = "O0000000"
                                 For ii = 0 To gblNumberOfItemTaxCodeRecords - 1
-                                    If (gblItemTaxCodes(ii).ItemID = LineItem.ItemID) Then
+                                    If (gblItemTaxCodes(ii).ItemID = Line.ItemCode) Then
                                         Line.TaxCode = gblItemTaxCodes(ii).TaxCode
                                         Exit For
                                     End If
@@ -358,7 +358,7 @@ Module AvalaraFunctions
                     ' no match, the usage type stays empty.
                     If (gblNumberOfCustomerRecords > 0) Then
                         For ii = 0 To gblNumberOfCustomerRecords - 1
-                            If (CustomerData.CustomerID = gblCustomers(ii).CustomerID) Then
+                            If (CustomerID = gblCustomers(ii).CustomerID) Then
                                 .CustomerUsageType = gblCustomers(ii).EntityUseCode
                                 Exit For
                             End If
@@ -420,7 +420,7 @@ Module AvalaraFunctions
                         ' types become "". "No number" and "Unposted" keep their status.
                         If ((gblTransactions(i).Status <> "No number") And (gblTransactions(i).Status <> "Unposted")) Then
                             Select Case gblTransactions(i).Type
-                                Case "Sales Invoice", "Sales From Proposal", "Sales Credit Memo", "Receipt"
+                                Case "Sales Invoice", "Sales from Proposal", "Sales Credit Memo", "Receipt"
                                     taxStatus = "Saved"
                                 Case Else
                                     taxStatus = ""
@@ -565,7 +565,7 @@ Module AvalaraFunctions
     End Function
 
     ''' <summary>
-    ''' The CancelCode depends on gblDevelopmentMode. The document is always cancelled as a
+    ''' The CancelCode depends on gblDevelopmentMode and Committed. The document is always cancelled as a
     ''' SalesInvoice under gblSage50CompanyCode.
     ''' </summary>
     Friend Function DeleteTransaction(ByVal DocCode As String, ByVal Committed As Boolean) As Boolean
@@ -578,7 +578,7 @@ Module AvalaraFunctions
         Dim cancelTaxResult As TaxService.CancelTaxResult
         Dim Success As Boolean = False
 
-        If (gblDevelopmentMode = True) Then
+        If (gblDevelopmentMode = True And Committed = False) Then
             'Always cancel the tax if in Development Mode
             CancelTaxRequest.CancelCode = TaxService.CancelCode.DocDeleted
         Else
@@ -593,11 +593,12 @@ Module AvalaraFunctions
         formMain.SetConfig(taxSvc)
         Try
             cancelTaxResult = taxSvc.CancelTax(CancelTaxRequest)
-            ' The second CancelTax call, with the same request, happens only in development mode,
-            ' only after a first success, and only for committed documents. The result returned is
-            ' that of the last call made.
+            ' The second CancelTax call, which deletes the document the first one voided, happens
+            ' only in development mode, only after a first success, and only for committed
+            ' documents. The result returned is that of the last call made.
             If ((cancelTaxResult.ResultCode.ToString() = "Success") And (gblDevelopmentMode = True)) Then
                 If (Committed = True) Then
+                    CancelTaxRequest.CancelCode = TaxService.CancelCode.DocDeleted
                     cancelTaxResult = taxSvc.CancelTax(CancelTaxRequest)
                 End If
             End If
@@ -714,8 +715,7 @@ Module AvalaraFunctions
                             gblTransactions(i).Message = msg
                         End If
                     Catch ex As Exception
-                        ' After an exception, neither counter changes, so the summary can show
-                        ' fewer transactions than were selected.
+                        PostsFailed = PostsFailed + 1
                         MsgBox("TaxSvc.PostTax failed:" + Chr(13) + Chr(10) + ex.Message)
                     End Try
             End Select
