@@ -61,6 +61,13 @@ Public Class JobTests
         Config.ConnTextboxKey.Text = "TESTLICENSE"
         Config.ConnButtonTestConnection.PerformClick()
         Assert.Equal("AvaTax stand-in 1.0", Config.ConnLabelAvaTaxServiceVersion.Text)
+        Assert.False(Config.ConnTextboxKey.Enabled)
+
+        ' A failed test after a good one leaves the fields open for correction.
+        Config.ConnButtonEdit.PerformClick()
+        Config.ConnTextboxKey.Text = ""
+        Config.ConnButtonTestConnection.PerformClick()
+        Assert.True(Config.ConnTextboxKey.Enabled)
     End Sub
 
     <Fact>

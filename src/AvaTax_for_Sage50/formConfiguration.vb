@@ -234,6 +234,8 @@ Public Class formConfiguration
         Try
             Me.Cursor = Cursors.WaitCursor
 
+            isConnectionSuccess = False
+
             Dim client As New TaxSvc()
 
             SetConfig(client)
@@ -427,7 +429,7 @@ Public Class formConfiguration
     End Sub
 
     Private Sub lvShipOptions_Click(sender As Object, e As EventArgs) Handles lvShipOptions.Click
-        gblSelectedShipOption = lvShipOptions.SelectedIndices.Item(0).ToString
+        gblSelectedShipOption = lvShipOptions.SelectedItems(0).Tag.ToString
 
         frmShipOption.ShowDialog()
 
@@ -568,7 +570,7 @@ Public Class formConfiguration
 
         ItemTaxCodeIncrement = 0
         TopSearchPoint = 0
-        GoOn = False
+        GoOn = (gblNumberOfItemTaxCodeRecords = 0)
 
         ' First pass compacts gblItemTaxCodes in place. Entries whose ItemID is still found in
         ' LineItem are copied down to slot TopSearchPoint, and the rest get overwritten. Example:
@@ -612,8 +614,12 @@ Public Class formConfiguration
         Loop
 
         ' TopSearchPoint is not advanced for the last entry because GoOn is already True by then,
-        ' so one is added here to get the count.
-        gblNumberOfItemTaxCodeRecords = TopSearchPoint + 1
+        ' so one is added here to get the count when the last lookup matched.
+        If status = bts.OK And ItemTaxCodeIncrement > 0 Then
+            gblNumberOfItemTaxCodeRecords = TopSearchPoint + 1
+        Else
+            gblNumberOfItemTaxCodeRecords = TopSearchPoint
+        End If
 
         'now from the top of the Sage50 line item file push active items into the Avalara item tax code variable
         status = bt.btGetFirst(0, 0)
@@ -691,8 +697,10 @@ Public Class formConfiguration
             tbRequestTimeout.Text = "0"
         End If
 
-        If RequestTimeoutChanged Then
-            ' Saved only when TextChanged saw a numeric value since the tab was entered.
+        Dim NewTimeout As Integer
+        If RequestTimeoutChanged AndAlso Integer.TryParse(tbRequestTimeout.Text, NewTimeout) AndAlso NewTimeout >= 0 Then
+            ' Saved only when TextChanged saw a numeric value since the tab was entered and the
+            ' text is a non-negative integer.
             gblAvaTaxRequestTimeout = tbRequestTimeout.Text
             XmlFunctions.UpdateXmlGeneralData()
 
@@ -762,7 +770,7 @@ Public Class formConfiguration
         'Sage50 customer array
         CustomerIncrement = 0
         TopSearchPoint = 0
-        GoOn = False
+        GoOn = (gblNumberOfCustomerRecords = 0)
 
         ' Same two-pass merge as buttonTaxCodeSynchronize_Click, here against Customer.Dat and
         ' keyed on CustomerID.
@@ -792,8 +800,13 @@ Public Class formConfiguration
 
         Loop
 
-        ' As in the item sync, the last kept entry is not counted by the loop, hence the +1.
-        gblNumberOfCustomerRecords = TopSearchPoint + 1
+        ' As in the item sync, the last kept entry is not counted by the loop, hence the +1 when
+        ' the last lookup matched.
+        If status = bts.OK And CustomerIncrement > 0 Then
+            gblNumberOfCustomerRecords = TopSearchPoint + 1
+        Else
+            gblNumberOfCustomerRecords = TopSearchPoint
+        End If
 
         'now from the top of the Sage50 customer file push active customers into the Avalare Customers variable
         status = bt.btGetFirst(0, 0)
