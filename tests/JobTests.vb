@@ -192,9 +192,9 @@ Public Class JobTests
         Assert.Equal("", gblTransactions.First(Function(t) t.Reference = "1001").Status2)
     End Sub
 
-    <Fact>
-    Public Sub ShowDetailGetsTheTaxAndWritesTheChangeToTheCompanyData()
-        SelectTransactions(Function(i) i.SubItems(2).Text = "1002")
+    ''' <summary>Show Detail on the listed document Reference: Get Tax, OK (update), Close.</summary>
+    Private Function GetTaxInShowDetail(ByVal Reference As String) As formGetTaxResult
+        SelectTransactions(Function(i) i.SubItems(2).Text = Reference)
         Dim Shown As formGetTaxResult = Nothing
         Expect(Of formGetTax)(Sub(f) Invoke(f, "buttonGetTax_Click", f, EventArgs.Empty))
         Expect(Of formGetTaxResult)(Sub(f)
@@ -203,12 +203,21 @@ Public Class JobTests
                                     End Sub)
         Expect(Of formGetTax)(Sub(f) f.Close())
         Main.buttonGetTax.PerformClick()
+        Return Shown
+    End Function
+
+    <Fact>
+    Public Sub ShowDetailGetsTheTaxAndWritesTheChangeToTheCompanyData()
+        Dim Shown As formGetTaxResult = GetTaxInShowDetail("1002")
         ' New York taxes everything shipped there, freight too: 285.00 x 8.5 %.
         Assert.Equal("24.23", Shown.labelTotalTax.Text)
         Assert.Equal(-24.23, TaxRow(2), 2)
         Assert.Equal(309.23, HeaderAmount(2), 2)
         Assert.Equal("24.23", Row("1002").SubItems(5).Text)
         Assert.Equal("309.23", Row("1002").SubItems(4).Text)
+
+        ' A credit memo linked to no invoice is sent with its own date.
+        Assert.Equal(Today.ToShortDateString, GetTaxInShowDetail("CM1001").labelDocDate.Text)
     End Sub
 
     <Fact>

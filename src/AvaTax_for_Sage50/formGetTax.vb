@@ -232,9 +232,9 @@ Friend Class formGetTax
                     Else
                         row(LineColumns.TaxCode.ToString) = "FR"
                         For x = 0 To gblNumberOfItemTaxCodeRecords - 1
-                            ' Matched on line.ItemID, the item buffer from the last successful
-                            ' item lookup, not on this row's ItemCode cell.
-                            If gblItemTaxCodes(x).ItemID = line.ItemID Then
+                            ' Matched on this row's ItemCode cell, which is empty when the row
+                            ' has no item or its item lookup failed.
+                            If gblItemTaxCodes(x).ItemID = row(LineColumns.ItemCode.ToString).ToString Then
                                 row(LineColumns.TaxCode.ToString) = gblItemTaxCodes(x).TaxCode
                                 Exit For
                             End If
@@ -283,6 +283,8 @@ Friend Class formGetTax
         dataConnection.btClose()
         dataConnection = Nothing
         jrnlRow = Nothing
+        itemConnection.btClose()
+        chartConnection.btClose()
 
     End Sub
 
@@ -315,6 +317,7 @@ Friend Class formGetTax
                 address.Country = company.Country
 
             End If
+            companyConnection.btClose()
         End If
 
     End Sub
@@ -383,7 +386,7 @@ Friend Class formGetTax
             request.CompanyCode = gblSage50CompanyCode
 
             request.DocCode = LabelDocumentCode.Text
-            If gblSelectedType = "Sales Credit Memo" Then
+            If gblSelectedType = "Sales Credit Memo" And mOtherNRecord <> 0 Then
                 request.DocDate = CDate(mOtherDate)
             Else
                 request.DocDate = CDate(mTrxDate)
@@ -555,10 +558,10 @@ Friend Class formGetTax
             status = customerConnection.btGetEqual(4, 0)
             If status = bts.OK Then
                 ' Found Customer. Get Bill-To address.
+                labelCustomerID.Text = customer.CustomerID
+                labelDocumentType.Text = gblSelectedType
                 status = addressesConnection.btOpen(gblSage50CompanyPath & "\" & ptf.Address, -2)
                 If status = bts.OK Then
-                    labelCustomerID.Text = customer.CustomerID
-                    labelDocumentType.Text = gblSelectedType
                     addresses.Initialize(addressesConnection.ThreadIndex)
                     addressesConnection.SetKeyInt32(customer.Index, 0)
                     addressesConnection.SetKeyInt32(0, 4)
@@ -582,80 +585,82 @@ Friend Class formGetTax
                     addressesConnection.btClose()
                     addressesConnection = Nothing
                     addresses = Nothing
-
-                    Dim x As Integer
-                    For x = 0 To gblNumberOfCustomerRecords - 1
-                        If customer.CustomerID = gblCustomers(x).CustomerID Then
-                            textCustomerUseType.Text = gblCustomers(x).EntityUseCode
-                            Exit For
-                        End If
-                    Next
-
-                    ' The ship-to name is sent as address Line1, which moves the street lines to
-                    ' Line2 and Line3. The ship-from address uses the same layout.
-                    mToLine1 = jrnlHdr.ShipToName
-                    mToLine2 = jrnlHdr.ShipToAddress1
-                    mToLine3 = jrnlHdr.ShipToAddress2
-                    mToCity = jrnlHdr.ShipToCity
-                    mToRegion = jrnlHdr.ShipToState
-                    mToPostalCode = jrnlHdr.ShipToZipcode
-                    mToCountry = jrnlHdr.ShipToCountry
-                    labelShipToName.Text = jrnlHdr.ShipToName
-                    labelShipToLine1.Text = jrnlHdr.ShipToAddress1
-                    If jrnlHdr.ShipToAddress2 = "" Then
-                        labelShipToLine2.Text = jrnlHdr.ShipToCity & ", " & jrnlHdr.ShipToState & " " & jrnlHdr.ShipToZipcode
-                        If jrnlHdr.ShipToCountry <> "" Then labelShipToLine3.Text = jrnlHdr.ShipToCountry
-                    Else
-                        labelShipToLine2.Text = jrnlHdr.ShipToAddress2
-                        labelShipToLine3.Text = jrnlHdr.ShipToCity & ", " & jrnlHdr.ShipToState & " " & jrnlHdr.ShipToZipcode
-                        If jrnlHdr.ShipToCountry <> "" Then labelShipToLine4.Text = jrnlHdr.ShipToCountry
-                    End If
-
-                    mTrxDate = jrnlHdr.TrxDate
-                    LabelDate.Text = Format(mTrxDate, "MMMM dd, yyyy")
-                    LabelReferenceTitle.Text = gblSelectedType & " No:"
-                    If gblSelectedType = "Quote" Then
-                        labelReferenceNo.Text = jrnlHdr.QuoteNumber
-                    Else
-                        labelReferenceNo.Text = jrnlHdr.Reference
-                    End If
-
-                    ' CustomerID:Reference becomes request.DocCode in DoTax. Changing this format
-                    ' changes the document code the service receives.
-                    LabelDocumentCode.Text = customer.CustomerID & ":" & jrnlHdr.Reference
-                    If gblSelectedType = "Quote" Or gblSelectedType = "Sales Order" Then
-                        LabelCustomerPO.Text = jrnlHdr.CustomerInvoiceNo
-                    Else
-                        LabelCustomerPO.Text = jrnlHdr.PurchaseOrderNumber
-                    End If
-
-                    ' A nonzero index counts as True, so a zero index skips the employee lookup.
-                    If jrnlHdr.SalesRepIndex Then
-                        Dim salesRepConnection As New Btrieve
-                        Dim employees As New PawCom2.Employees
-                        status = salesRepConnection.btOpen(gblSage50CompanyPath & "\" & ptf.Employee, -2)
-                        If status = bts.OK Then
-                            employees.Initialize(salesRepConnection.ThreadIndex)
-                            salesRepConnection.SetKeyInt32(jrnlHdr.SalesRepIndex, 0)
-                            status = salesRepConnection.btGetEqual(4, 0)
-                            If status = bts.OK Then
-                                labelSalesRep.Text = employees.EmployeeID
-                            End If
-                            salesRepConnection.btClose()
-                            employees = Nothing
-                        End If
-                        salesRepConnection = Nothing
-                    End If
-
-                    labelResaleNo.Text = customer.ResaleNumber
-                    mPosted = jrnlHdr.Posted
-                    ' LoadPeachtreeDetail needs mShipMethod to pick the tax code of TrxType 6
-                    ' rows.
-                    mShipMethod = jrnlHdr.ShipVia
-                    mJournalEx = jrnlHdr.JournalEx
-
-
+                Else
+                    WarningMsgBox("Could not open Address data.  Status = " & status)
                 End If
+
+                Dim x As Integer
+                For x = 0 To gblNumberOfCustomerRecords - 1
+                    If customer.CustomerID = gblCustomers(x).CustomerID Then
+                        textCustomerUseType.Text = gblCustomers(x).EntityUseCode
+                        Exit For
+                    End If
+                Next
+
+                ' The ship-to name is sent as address Line1, which moves the street lines to
+                ' Line2 and Line3. The ship-from address uses the same layout.
+                mToLine1 = jrnlHdr.ShipToName
+                mToLine2 = jrnlHdr.ShipToAddress1
+                mToLine3 = jrnlHdr.ShipToAddress2
+                mToCity = jrnlHdr.ShipToCity
+                mToRegion = jrnlHdr.ShipToState
+                mToPostalCode = jrnlHdr.ShipToZipcode
+                mToCountry = jrnlHdr.ShipToCountry
+                labelShipToName.Text = jrnlHdr.ShipToName
+                labelShipToLine1.Text = jrnlHdr.ShipToAddress1
+                If jrnlHdr.ShipToAddress2 = "" Then
+                    labelShipToLine2.Text = jrnlHdr.ShipToCity & ", " & jrnlHdr.ShipToState & " " & jrnlHdr.ShipToZipcode
+                    If jrnlHdr.ShipToCountry <> "" Then labelShipToLine3.Text = jrnlHdr.ShipToCountry
+                Else
+                    labelShipToLine2.Text = jrnlHdr.ShipToAddress2
+                    labelShipToLine3.Text = jrnlHdr.ShipToCity & ", " & jrnlHdr.ShipToState & " " & jrnlHdr.ShipToZipcode
+                    If jrnlHdr.ShipToCountry <> "" Then labelShipToLine4.Text = jrnlHdr.ShipToCountry
+                End If
+
+                mTrxDate = jrnlHdr.TrxDate
+                LabelDate.Text = Format(mTrxDate, "MMMM dd, yyyy")
+                LabelReferenceTitle.Text = gblSelectedType & " No:"
+                If gblSelectedType = "Quote" Then
+                    labelReferenceNo.Text = jrnlHdr.QuoteNumber
+                Else
+                    labelReferenceNo.Text = jrnlHdr.Reference
+                End If
+
+                ' CustomerID:Reference becomes request.DocCode in DoTax. Changing this format
+                ' changes the document code the service receives.
+                LabelDocumentCode.Text = customer.CustomerID & ":" & jrnlHdr.Reference
+                If gblSelectedType = "Quote" Or gblSelectedType = "Sales Order" Then
+                    LabelCustomerPO.Text = jrnlHdr.CustomerInvoiceNo
+                Else
+                    LabelCustomerPO.Text = jrnlHdr.PurchaseOrderNumber
+                End If
+
+                ' A nonzero index counts as True, so a zero index skips the employee lookup.
+                If jrnlHdr.SalesRepIndex Then
+                    Dim salesRepConnection As New Btrieve
+                    Dim employees As New PawCom2.Employees
+                    status = salesRepConnection.btOpen(gblSage50CompanyPath & "\" & ptf.Employee, -2)
+                    If status = bts.OK Then
+                        employees.Initialize(salesRepConnection.ThreadIndex)
+                        salesRepConnection.SetKeyInt32(jrnlHdr.SalesRepIndex, 0)
+                        status = salesRepConnection.btGetEqual(4, 0)
+                        If status = bts.OK Then
+                            labelSalesRep.Text = employees.EmployeeID
+                        End If
+                        salesRepConnection.btClose()
+                        employees = Nothing
+                    End If
+                    salesRepConnection = Nothing
+                End If
+
+                labelResaleNo.Text = customer.ResaleNumber
+                mPosted = jrnlHdr.Posted
+                ' LoadPeachtreeDetail needs mShipMethod to pick the tax code of TrxType 6
+                ' rows.
+                mShipMethod = jrnlHdr.ShipVia
+                mJournalEx = jrnlHdr.JournalEx
+
+
             Else
                 ' When the customer is missing, the ship-to fields, date and document code stay as
                 ' ClearPeachtreeHeader left them.
@@ -918,11 +923,16 @@ Friend Class formGetTax
                 status = dataConnection.btGetEqual(1, 0)
 
                 If status = bts.OK Then
-                    ' The read above reuses the jrnlHdr buffer, so from here jrnlHdr holds record
-                    ' otherNRecord, not the selected document. The ledger and customer steps below
-                    ' read its JournalEx, JournalID, IDNumber and Amount.
+                    ' The read above reuses the jrnlHdr buffer, so until the selected header is
+                    ' read back below, jrnlHdr holds record otherNRecord. The ledger and customer
+                    ' steps below read the selected header's JournalEx, JournalID, IDNumber and Amount.
                     jrnlHdr.PaidOnInvoice = jrnlHdr.PaidOnInvoice - difference
                     status = dataConnection.btUpdate(1, 0)
+                End If
+                dataConnection.SetKeyInt32(gblSelectedNRecord, 0)
+                status = dataConnection.btGetEqual(1, 0)
+                If status <> bts.OK Then
+                    error1 = True
                 End If
             End If
         End If
@@ -941,9 +951,9 @@ Friend Class formGetTax
                 .JournalID = jrnlHdr.JournalID
                 .TrxDate = jrnlHdr.TrxDate
                 .TrxType = 5
-                ' This follows the same PTVersion split as the JournalID 11 reads in
-                ' LoadPeachtreeDetail.
-                If PTVersion >= 19 Then
+                ' This follows the same split as the reads in LoadPeachtreeDetail: Extension
+                ' only for JournalID 11 below PTVersion 19, Amount otherwise.
+                If PTVersion >= 19 Or .JournalID <> 11 Then
                     .Amount = -gblTotalTax
                 Else
                     .Extension = -gblTotalTax
@@ -956,6 +966,7 @@ Friend Class formGetTax
             End With
             status = jrnlRowConnection.btInsert(0)
             If status <> bts.OK Then
+                error1 = True
                 WarningMsgBox("Insert of new tax line failed. Status = " & status)
             End If
         End If
