@@ -175,8 +175,14 @@ Public Class frmCustomerEntityUseCode
                             Exit For
                         End If
                     Next
-                    ' Only codes that match a standard code are skipped, so a standard code never
-                    ' shows twice.
+                    For Each existingItem As ListViewItem In .Items
+                        If existingItem.Text = SomeEntityUseCode Then
+                            FoundIt = True
+                            Exit For
+                        End If
+                    Next
+                    ' Codes that match a standard code or a row already in the list are skipped, so
+                    ' no code shows twice.
                     If FoundIt = False Then 'Don't add duplicate customer codes
                         Dim li1customer As New ListViewItem(SomeEntityUseCode)
                         li1customer.SubItems.Add(gblCustomers(j).CodeDescription)
@@ -237,9 +243,12 @@ Public Class frmCustomerEntityUseCode
             CodeDescription = tbCustomDescription.Text
         Else
             Dim selectedItems As System.Windows.Forms.ListView.SelectedListViewItemCollection
-            ' Reads the first selected row without checking the count. MultiSelect is off, so
-            ' there is at most one.
+            ' Reads the first selected row. MultiSelect is off, so there is at most one.
             selectedItems = lvEntityUseCode.SelectedItems
+            If selectedItems.Count = 0 Then
+                MsgBox("Please select a code or enter a custom code")
+                Exit Sub
+            End If
             EntityUseCode = selectedItems(0).Text
             CodeDescription = selectedItems(0).SubItems(1).Text
         End If
