@@ -117,6 +117,7 @@ Friend Class frmSelectPeachtreeDatabase
         ' check gblSelectCompanyCancelled instead of relying on the globals being unchanged. OK
         ' runs UpdateSelectedCompany a second time through here, and this repeats the same
         ' assignments.
+        StopSearch = True
         UpdateSelectedCompany()
     End Sub
 
@@ -364,10 +365,12 @@ Friend Class frmSelectPeachtreeDatabase
                                             ci = Nothing
 
                                         Next
+                                        subSubSubKey.Close()
 
                                     End If
 
                                 Next
+                                subSubKey.Close()
 
                             End If
 
@@ -467,16 +470,20 @@ Friend Class frmSelectPeachtreeDatabase
 
                                                     ci1 = Nothing
                                                 Next
+                                                subSubSubSubKey.Close()
                                             End If
                                         Next
+                                        subSubSubKey.Close()
                                     End If
                                 Next
+                                subSubKey.Close()
                             End If
                         Catch ex As Exception
                         End Try
                     End If
                 End If
             Next
+            subKey.Close()
 
             ' The ini files are read only when Software\Peachtree exists, because this is inside
             ' that If. Entries Company0 to Company9 under Open History are read until the first
@@ -775,9 +782,8 @@ Friend Class frmSelectPeachtreeDatabase
                     lvPreviousCompanies.Items.Add(itmAdditional)
                     m_AdditionalCount = m_AdditionalCount + 1
                     With lvPreviousCompanies
-                        i = .Items.Count
-                        .Items(i - 1).Focused = True
-                        .Items(i - 1).EnsureVisible()
+                        itmAdditional.Focused = True
+                        itmAdditional.EnsureVisible()
                         .Select()
                     End With
 

@@ -119,6 +119,7 @@ Class frmSelectPeachtreeDatabase
     Private Sub FormSelectPeachtreeDatabase_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' This runs on every close, including Cancel. A selected row therefore still updates the
         ' globals, and gblSelectCompanyCancelled is what marks a cancel.
+        StopSearch = True
         UpdateSelectedCompany()
     End Sub
 
@@ -315,8 +316,10 @@ Class frmSelectPeachtreeDatabase
                                             pBtrieve = Nothing
                                             pcomp = Nothing
                                         Next path
+                                        DBPath.Close()
                                     End If
                                 Next folder
+                                versionKey.Close()
                             End If
                         Catch ex As Exception
                         End Try
@@ -338,6 +341,7 @@ Class frmSelectPeachtreeDatabase
                                 DBPath = Registry.CurrentUser.OpenSubKey(path, False)
                                 If DBPath IsNot Nothing Then
                                     Dim asVersionFolder() As String = DBPath.GetSubKeyNames()
+                                    DBPath.Close()
                                     For Each VersionPath As String In asVersionFolder
                                         path = "Software\Peachtree\Version\" + folder + "\Open History\" + VersionPath
                                         DBPath = Registry.CurrentUser.OpenSubKey(path, False)
@@ -392,15 +396,18 @@ Class frmSelectPeachtreeDatabase
                                                 pBtrieve = Nothing
                                                 pcomp = Nothing
                                             Next path
+                                            DBPath.Close()
                                         End If
                                     Next VersionPath
                                 End If
                             Next folder
+                            versionKey.Close()
                         End If
                     Catch ex As Exception
                     End Try
                 End If
             Next foldername
+            rkLocalMachinePervasive.Close()
 
             ' FirstAccounting
             Dim sPath, sCompanyPath As String
@@ -661,11 +668,10 @@ Class frmSelectPeachtreeDatabase
                     End With
                     m_AdditionalCount = m_AdditionalCount + 1
                     With lvPreviousCompanies
-                        Dim itemcount As Integer = .Items.Count
                         ' The new row is focused and scrolled into view but not selected, so the
                         ' user's selection is unchanged.
-                        .Items(itemcount - 1).Focused = True
-                        .Items(itemcount - 1).EnsureVisible()
+                        itm.Focused = True
+                        itm.EnsureVisible()
                         .Select()
 
 
