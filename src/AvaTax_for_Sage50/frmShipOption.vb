@@ -15,7 +15,7 @@ Public Class frmShipOption
             .Sorting = SortOrder.None
             If gblNumberOfCustomTaxCodeRecords > 0 Then
                 For I As Integer = 0 To gblNumberOfCustomTaxCodeRecords - 1
-                    If gblCustomTaxCodes(I).TaxCode.Substring(0, 2) = "FR" Then
+                    If gblCustomTaxCodes(I).TaxCode.StartsWith("FR", System.StringComparison.Ordinal) Then
 
                         Dim item As New ListViewItem(gblCustomTaxCodes(I).TaxCode)
                         item.SubItems.Add(gblCustomTaxCodes(I).Description)
