@@ -565,8 +565,8 @@ Module AvalaraFunctions
     End Function
 
     ''' <summary>
-    ''' The CancelCode depends on gblDevelopmentMode and Committed. The document is always cancelled as a
-    ''' SalesInvoice under gblSage50CompanyCode.
+    ''' The CancelCode depends on gblDevelopmentMode and Committed. The document is always
+    ''' cancelled as a SalesInvoice under gblSage50CompanyCode.
     ''' </summary>
     Friend Function DeleteTransaction(ByVal DocCode As String, ByVal Committed As Boolean) As Boolean
         'Remove the specified document from AvaTax.  First delete the computed tax amounts and then, if the
