@@ -150,7 +150,9 @@ Public Class JobTests
 
     <Fact>
     Public Sub SelectTransactionsListsTheCompanysAvataxSalesDocumentsAndFillsTheMainList()
+        Dim OpenFiles As Integer = ThreadArray.Count(Function(p) p.IsOpen)
         SelectTransactions()
+        Assert.Equal(OpenFiles, ThreadArray.Count(Function(p) p.IsOpen))
         Assert.Equal(5, gblNTransactions)
         Assert.True(Main.GroupBoxTransaction.Visible)
         Assert.Equal("Sales Invoice", Row("1001").Text)

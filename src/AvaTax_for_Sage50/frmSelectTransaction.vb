@@ -865,6 +865,10 @@ ExitLoop:
         btrHeader = Nothing
         JrnlData = Nothing
 
+        btrDetail.btClose()
+        btrDetail = Nothing
+        DetailData = Nothing
+
         taxClient = Nothing
         historyRequest = Nothing
         historyResult = Nothing
