@@ -75,6 +75,23 @@ Public Class JobTests
         ' The account service knows the company by the code Configuration gave it.
         gblCompanyLookup(0).CompanyCode = "CEDARRIDGE"
         XmlFunctions.UpdateXmlGeneralData()
+        ' A list file without its count: the company's copy is written again from the Data_Path
+        ' copy, and a Data_Path copy without one is read as an empty list.
+        Dim DataCopy As String = Path.Combine(CStr(GetType(XmlFunctions).GetMethod("Data_Path", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)), "AvaTaxTaxCodes.xml")
+        Dim Head As String = "<?xml version=""1.0""?><AvaTaxTaxCodes><NumberOfTaxCodeRecords>"
+        Dim NoCount As String = Head & "</NumberOfTaxCodeRecords></AvaTaxTaxCodes>"
+        File.WriteAllText(DataCopy, Head & "1</NumberOfTaxCodeRecords><TaxCodeRecord><TaxCode>P0000000</TaxCode></TaxCodeRecord></AvaTaxTaxCodes>")
+        File.WriteAllText(Path.Combine(Company, "AvaTaxTaxCodes.xml"), NoCount)
+        XmlFunctions.ReadXMLTaxCodes()
+        Assert.Equal("P0000000", gblAvaTaxTaxCodes(0).TaxCode)
+        Assert.Contains("<NumberOfTaxCodeRecords>1<", File.ReadAllText(Path.Combine(Company, "AvaTaxTaxCodes.xml")))
+        File.Delete(Path.Combine(Company, "AvaTaxTaxCodes.xml"))
+        File.WriteAllText(DataCopy, NoCount)
+        XmlFunctions.ReadXMLTaxCodes()
+        File.Delete(DataCopy)
+        Assert.Equal(0, gblNumberOfAvaTaxTaxCodeRecords)
+        Assert.Empty(Messages)
+
         Dim Config As formConfiguration = Configuration()
         Config.TabControl1.SelectedTab = Config.TabPageTaxCodes
         Config.btnUpdateTaxCodes.PerformClick()

@@ -552,7 +552,11 @@ Module XmlFunctions
                 gblNumberOfAvaTaxTaxCodeRecords = CInt(textReader.Value)
             Else
                 gblNumberOfAvaTaxTaxCodeRecords = 0
-                UpdateXmlTaxCodes()
+                textReader.Close()
+                ' Only the company's copy is written again. UpdateXmlTaxCodes reads the list once
+                ' more first, so a Data_Path copy without a count would bring the read back here.
+                If File.Exists(gblSage50CompanyPath + "\" & AvaTaxTaxCodeFilename) Then UpdateXmlTaxCodes()
+                Exit Sub
             End If
 
             Name = ""
