@@ -1124,10 +1124,9 @@ Public Class Btrieve
         Dim btrOperation As Int16 = 3 + LockBias
         Try
             With ThreadArray(pbIndex)
-                ' As with insert, the update writes exactly RecordLength bytes. That value was set
-                ' at open time from the header or from the first physical record, so a record of a
-                ' different length needs RecordLength to match before updating.
-                Dim DataBufferLength As Int32 = .RecordLength
+                ' The update writes the length of the record last read (RecordLengthRead), which
+                ' is the record being updated, so a variable-length record keeps its own length.
+                Dim DataBufferLength As Int32 = .DataBufferLength
                 .KeyBufferLength = 255
 
                 Status = BTRCALL(btrOperation, .PB, .DataBuffer, DataBufferLength, .KeyBuffer, .KeyBufferLength, KeyNumber)
