@@ -168,6 +168,7 @@ Public Class JobTests
     <Fact>
     Public Sub SelectTransactionsListsTheCompanysAvataxSalesDocumentsAndFillsTheMainList()
         Dim OpenFiles As Integer = ThreadArray.Count(Function(p) p.IsOpen)
+        My.MySettings.Default.DefaultTransactionDateRange = "This Month"
         SelectTransactions()
         Assert.Equal(OpenFiles, ThreadArray.Count(Function(p) p.IsOpen))
         Assert.Equal(5, gblNTransactions)

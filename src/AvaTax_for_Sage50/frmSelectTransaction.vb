@@ -154,11 +154,9 @@ Public Class frmSelectTransaction
             SetDefaultDateRange(myGeneralData, StartDate, EndDate)
             ComboBoxFrom.Text = Format(StartDate, "MMMM dd, yyyy")
             ComboBoxTo.Text = Format(EndDate, "MMMM dd, yyyy")
-            If My.Settings.DefaultTransactionDateRange = "Sage50 Current Month" Then
-                Btrieve.btClose()
-                Btrieve = Nothing
-                myGeneralData = Nothing
-            End If
+            Btrieve.btClose()
+            Btrieve = Nothing
+            myGeneralData = Nothing
 
 
             formMain.Cursor = Cursors.WaitCursor
